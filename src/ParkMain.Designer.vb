@@ -1,0 +1,52 @@
+Partial Class ParkMain
+    Inherits ISH.PlugInLib.AbstractPlugInUC
+
+    Friend WithEvents panTop As System.Windows.Forms.Panel
+    Friend WithEvents panMain As System.Windows.Forms.Panel
+    Friend WithEvents cmbAbteilung As System.Windows.Forms.ComboBox
+    Friend WithEvents cmd_AbtAdd As System.Windows.Forms.Button
+    Friend WithEvents cmbVersion As System.Windows.Forms.ComboBox
+    Friend WithEvents dgParkUser As ISH.ISH_DataGridView
+    Friend WithEvents dgParkplatz As ISH.ISH_DataGridView
+    Friend WithEvents cmdPTypeAdd As System.Windows.Forms.Button
+    Friend WithEvents splMain As System.Windows.Forms.SplitContainer
+    Friend WithEvents cmdVersion As System.Windows.Forms.Button
+    Friend WithEvents cmsParkplatz As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents cmsParkMainUserDel As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents lblZugew As System.Windows.Forms.Label
+    Friend WithEvents lblNoAbt As System.Windows.Forms.Label
+    Friend WithEvents lblNoDrawing As System.Windows.Forms.Label
+    Friend WithEvents lblNoKeyData As System.Windows.Forms.Label
+    Friend WithEvents lblNoDataSource As System.Windows.Forms.Label
+    Friend WithEvents cmdRefreshAbtList As System.Windows.Forms.Button
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents cmsRkvAdd As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmsRkvDel As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmsSepDeleteParkplatz As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuLabel3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmsParkplatzSuchen As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents toolRaum As ISH.ISHToolStrip
+    Friend WithEvents tscUAbtFilter As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents tsbEnableFilter As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmbUAbtParkUser As System.Windows.Forms.ComboBox
+    Friend WithEvents chkOnlyZugew As System.Windows.Forms.CheckBox
+    Friend WithEvents colPL_ParkUser As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents panRight As System.Windows.Forms.Panel
+    Friend WithEvents panLeft As System.Windows.Forms.Panel
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents tsbNutzerEdit As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbParkAttach As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents cmdCancelParkGridCahnges As System.Windows.Forms.Button
+    Friend WithEvents imgButtons As System.Windows.Forms.ImageList
+    Friend WithEvents cmdSaveParkGridChanges As System.Windows.Forms.Button
+    Friend WithEvents mnuLabel2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuLabel1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuCancel As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmdFindPerson As System.Windows.Forms.Button
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents tsbColumnOptions As System.Windows.Forms.ToolStripSplitButton
+    Friend WithEvents mnuShowOptionalFields As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents chkAskMove As System.Windows.Forms.ToolStripMenuItem
+End Class
