@@ -76,7 +76,7 @@ Public Class BogenEdit
             ' Permissions are applied only in edit mode, so new surveys always open writable.
             Berechtigung()
 
-        ElseIf m_ModeEnum = ModeEnumErhebung.nueu Then
+        ElseIf m_ModeEnum = ModeEnumErhebung.neu Then
             tbLiegID.Text = m_LiegID
             ' The Objekt-ID can be entered only when creating a survey.
             tbObjID.ReadOnly = False
@@ -245,7 +245,7 @@ Public Class BogenEdit
                 ' clears the row states so the next save does not send the same rows again.
                 m_datatable.AcceptChanges()
 
-            ElseIf m_ModeEnum = ModeEnumErhebung.nueu Then
+            ElseIf m_ModeEnum = ModeEnumErhebung.neu Then
                 ' The Objekt-ID must be numeric and greater than zero. This means "000" cannot be
                 ' used to create a survey here.
                 If IsNumeric(tbObjID.Text) AndAlso CDbl(tbObjID.Text) > 0 Then
@@ -298,7 +298,7 @@ Public Class BogenEdit
     Private Sub cmdAnmerkung_Click(sender As System.Object, e As System.EventArgs) Handles cmdAnmerkung.Click
         ' A new survey is saved first so that the remark form gets a real survey ID. The state of
         ' cmdSave tells that form whether writing is allowed.
-        If m_ModeEnum = ModeEnumErhebung.nueu Then
+        If m_ModeEnum = ModeEnumErhebung.neu Then
             SaveParkplatzerhebung()
         End If
 

@@ -28,7 +28,7 @@ Partial Class ParkAddTyp
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(ParkAddTyp))
         Me.TableLayoutPanel1 = New System.Windows.Forms.TableLayoutPanel()
         Me.Panel2 = New System.Windows.Forms.Panel()
-        Me.dgAbt = New TORTERIO.TORTERIO_DataGridView()
+        Me.dgAbt = New ISH.ISH_DataGridView()
         Me.colID = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.colTyp = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.colLiegid = New System.Windows.Forms.DataGridViewTextBoxColumn()
@@ -40,7 +40,7 @@ Partial Class ParkAddTyp
         Me.cmdSave = New System.Windows.Forms.Button()
         Me.cmbPTyp = New System.Windows.Forms.ComboBox()
         Me.cmdHelp = New System.Windows.Forms.Button()
-        Me.hlp = New TORTERIO.BLL.TORTERIOHelpProvider()
+        Me.hlp = New ISH.BLL.ISHHelpProvider()
         Me.TableLayoutPanel1.SuspendLayout()
         CType(Me.dgAbt, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.TableLayoutPanel2.SuspendLayout()
@@ -76,7 +76,7 @@ Partial Class ParkAddTyp
         'Panel2
         '
         Me.Panel2.Anchor = CType((System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Panel2.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.AccentColor
+        Me.Panel2.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.AccentColor
         Me.TableLayoutPanel1.SetColumnSpan(Me.Panel2, 3)
         Me.Panel2.Location = New System.Drawing.Point(3, 387)
         Me.Panel2.Name = "Panel2"
@@ -155,7 +155,7 @@ Partial Class ParkAddTyp
         'Panel1
         '
         Me.Panel1.Anchor = CType((System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Panel1.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.AccentColor
+        Me.Panel1.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.AccentColor
         Me.TableLayoutPanel1.SetColumnSpan(Me.Panel1, 3)
         Me.Panel1.Location = New System.Drawing.Point(3, 37)
         Me.Panel1.Name = "Panel1"
@@ -302,7 +302,7 @@ Partial Class ParkAddTyp
 
     End Sub
     Friend WithEvents TableLayoutPanel1 As TableLayoutPanel
-    Friend WithEvents dgAbt As TORTERIO.TORTERIO_DataGridView
+    Friend WithEvents dgAbt As ISH.ISH_DataGridView
     Friend WithEvents Panel1 As Panel
     Friend WithEvents cmdAdd As Button
     Friend WithEvents TableLayoutPanel2 As TableLayoutPanel

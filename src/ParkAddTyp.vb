@@ -1,25 +1,25 @@
-Imports TORTERIO.XMLStructure
-Imports TORTERIO.BLL
-Imports TORTERIO.PlugInLib
+Imports ISH.XMLStructure
+Imports ISH.BLL
+Imports ISH.PlugInLib
 Imports System.Windows.Forms
 
 ''' <summary>
 ''' Edits the parking-space types of property m_LiegId. m_UID is passed with each rename.
 ''' </summary>
 Public Class ParkAddTyp
-    Private m_DataSource As TORTERIODataSource
-    Private m_SecPolicy As DRARALIOSecurityPolicy
+    Private m_DataSource As ISHDataSource
+    Private m_SecPolicy As LROOESecurityPolicy
     Private m_PluginManager As PlugInManager
     Private m_datatable As DataTable
     Private m_LiegId As String
     Private m_UID As Integer
 
-    Public Sub New(DataSource As TORTERIODataSource, LiegId As String, UID As Integer)
+    Public Sub New(DataSource As ISHDataSource, LiegId As String, UID As Integer)
         InitializeComponent()
         m_DataSource = DataSource
         m_LiegId = LiegId
         m_UID = UID
-        CType(hlp, TORTERIOHelpProvider).InitializeHelpNamespaceFromType(GetType(ParkMain))
+        CType(hlp, ISHHelpProvider).InitializeHelpNamespaceFromType(GetType(ParkMain))
     End Sub
 
     Private Sub ParkAddTyp_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -197,6 +197,6 @@ Public Class ParkAddTyp
     End Sub
 
     Private Sub cmdHelp_Click(sender As Object, e As EventArgs) Handles cmdHelp.Click
-        TORTERIO.PlugInLib.PlugInManager.ShowHelp(Me, "ms-its:hilfesystem.chm::/Parkplatzmanagement.chm::/Parkplatzmanagement.htm#ParkTypEdit")
+        ISH.PlugInLib.PlugInManager.ShowHelp(Me, "ms-its:hilfesystem.chm::/Parkplatzmanagement.chm::/Parkplatzmanagement.htm#ParkTypEdit")
     End Sub
 End Class

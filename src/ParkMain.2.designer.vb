@@ -1,5 +1,5 @@
 Partial Public Class ParkMain
-    Inherits TORTERIO.PlugInLib.AbstractPlugInUC
+    Inherits ISH.PlugInLib.AbstractPlugInUC
 
 #Region "Vom Komponenten-Designer generierter Code"
     Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
@@ -39,7 +39,7 @@ Partial Public Class ParkMain
     Friend WithEvents colPP_Fill As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents cmsDeleteParkplatz As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents hlp As TORTERIO.BLL.TORTERIOHelpProvider
+    Friend WithEvents hlp As ISH.BLL.ISHHelpProvider
 #End Region
 
     Public Enum ErrScreenEnum As Integer

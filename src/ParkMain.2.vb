@@ -17,10 +17,6 @@ Partial Public Class ParkMain
 
 #Region "member variables"
 
-    ''' <summary>
-    ''' Konstante der SQL-Datenquelle
-    ''' </summary>
-    Private Const SQL_DS_Name As String = "DRARALIO_SQLServer"
 
 
 #End Region
@@ -41,10 +37,10 @@ Partial Public Class ParkMain
 
     Private Sub CheckRights()
 
-        m_SecPolicy = DRARALIOSecurityProvider.GetInheritedSecPolicyProjectDependend(ProvidedName, m_GeschossId)
-        m_SecPolicyBest = DRARALIOSecurityProvider.GetInheritedSecPolicyProjectDependend(ProvNameBestand, m_GeschossId)
-        m_SecPolicyPlan = DRARALIOSecurityProvider.GetInheritedSecPolicyProjectDependend(ProvNamePlanung, m_GeschossId)
-        m_SecPolicyVers = DRARALIOSecurityProvider.GetInheritedSecPolicyProjectDependend(ProvNameVersVW, m_GeschossId)
+        m_SecPolicy = LROOESecurityProvider.GetInheritedSecPolicyProjectDependend(ProvidedName, m_GeschossId)
+        m_SecPolicyBest = LROOESecurityProvider.GetInheritedSecPolicyProjectDependend(ProvNameBestand, m_GeschossId)
+        m_SecPolicyPlan = LROOESecurityProvider.GetInheritedSecPolicyProjectDependend(ProvNamePlanung, m_GeschossId)
+        m_SecPolicyVers = LROOESecurityProvider.GetInheritedSecPolicyProjectDependend(ProvNameVersVW, m_GeschossId)
 
         If Not m_SecPolicyBest.AllowRead AndAlso Not m_SecPolicyBest.AllowWrite Then
             ' If the floor-level id grants neither read nor write on the Bestand policy, all
@@ -54,10 +50,10 @@ Partial Public Class ParkMain
             ' cannot fail here.
             m_GeschossId = m_GeschossId.Substring(0, 6) & "-000"
 
-            m_SecPolicy = DRARALIOSecurityProvider.GetInheritedSecPolicyProjectDependend(ProvidedName, m_GeschossId)
-            m_SecPolicyBest = DRARALIOSecurityProvider.GetInheritedSecPolicyProjectDependend(ProvNameBestand, m_GeschossId)
-            m_SecPolicyPlan = DRARALIOSecurityProvider.GetInheritedSecPolicyProjectDependend(ProvNamePlanung, m_GeschossId)
-            m_SecPolicyVers = DRARALIOSecurityProvider.GetInheritedSecPolicyProjectDependend(ProvNameVersVW, m_GeschossId)
+            m_SecPolicy = LROOESecurityProvider.GetInheritedSecPolicyProjectDependend(ProvidedName, m_GeschossId)
+            m_SecPolicyBest = LROOESecurityProvider.GetInheritedSecPolicyProjectDependend(ProvNameBestand, m_GeschossId)
+            m_SecPolicyPlan = LROOESecurityProvider.GetInheritedSecPolicyProjectDependend(ProvNamePlanung, m_GeschossId)
+            m_SecPolicyVers = LROOESecurityProvider.GetInheritedSecPolicyProjectDependend(ProvNameVersVW, m_GeschossId)
         End If
 
         ' Version management is available with write rights on either the version or the

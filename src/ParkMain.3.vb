@@ -1,20 +1,20 @@
 Imports System.Windows.Forms.ToolBarButton
-Imports TORTERIO.LogHandler
+Imports ISH.LogHandler
 Imports System.ComponentModel
-Imports TORTERIO.Interfaces
-Imports TORTERIO.TORTERIOUtilities
+Imports ISH.Interfaces
+Imports ISH.ISHUtilities
 Imports Secure = Secure.Interface
 Imports rkv = RKVView.BLL
-Imports LROOEXMLData = TORTERIO.XMLClasses
-Imports TORTERIO.Persistence
+Imports LROOEXMLData = ISH.XMLClasses
+Imports ISH.Persistence
 Imports System.Security.Cryptography
-Imports TORTERIO.BLL
-Imports TORTERIO.XMLClasses
+Imports ISH.BLL
+Imports ISH.XMLClasses
 Imports System.Data
-Imports TORTERIO.BLL.Persons
+Imports ISH.BLL.Persons
 
 Partial Public Class ParkMain
-    Inherits TORTERIO.PlugInLib.AbstractPlugInUC
+    Inherits ISH.PlugInLib.AbstractPlugInUC
 
 #Region "Private Methods"
 
@@ -468,7 +468,7 @@ Partial Public Class ParkMain
     Private Sub cmdVersion_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdVersion.Click
         If Not m_LiegId Is Nothing AndAlso m_LiegId.Length > 0 AndAlso m_LiegId <> String.Empty Then
             Dim VFrm As FVersionAdmin
-            VFrm = New FVersionAdmin(m_datasource, 6, m_LiegId, DRARALIOSecurityProvider.CurrentUser.ID, New Integer() {6})
+            VFrm = New FVersionAdmin(m_datasource, 6, m_LiegId, LROOESecurityProvider.CurrentUser.ID, New Integer() {6})
             Dim ucVF As ucVersionAdmin = VFrm.VersionAdmin
             ' New, delete, copy and edit need write rights on either the plan or the version.
             ' Bestand needs version write rights alone.

@@ -1,15 +1,15 @@
-Imports TORTERIO
-Imports TORTERIO.XMLStructure
-Imports TORTERIO.TORTERIO2DEngine
-Imports TORTERIO.TORTERIO2DEngine.TORTERIOGraphObjects
-Imports TORTERIO.BLL
-Imports TORTERIO.BLL.Common
-Imports TORTERIO.BLL.DRARALIO
-Imports TORTERIO.PlugInLib
+Imports ISH
+Imports ISH.XMLStructure
+Imports ISH.ISH2DEngine
+Imports ISH.ISH2DEngine.ISHGraphObjects
+Imports ISH.BLL
+Imports ISH.BLL.Common
+Imports ISH.BLL.LROOE
+Imports ISH.PlugInLib
 
 
 Partial Public Class ParkMain
-    Inherits TORTERIO.PlugInLib.AbstractPlugInUC
+    Inherits ISH.PlugInLib.AbstractPlugInUC
 
 #Region "Member"
 
@@ -306,8 +306,8 @@ Partial Public Class ParkMain
 
             ' The report window opens only when a floor id is known. The id list may be empty.
             If m_GeschossId <> String.Empty Then
-                Dim strTemplatepath As String = TORTERIO.PlugInLib.PlugInManager.ReportsPath
-                Dim oRepWin As New FReports(strTemplatepath, "PM", New String() {m_GeschossId}, m_datasource.Connection, strRkvIdListe, DRARALIOSecurityProvider.CurrentUser.Name)
+                Dim strTemplatepath As String = ISH.PlugInLib.PlugInManager.ReportsPath
+                Dim oRepWin As New FReports(strTemplatepath, "PM", New String() {m_GeschossId}, m_datasource.Connection, strRkvIdListe, LROOESecurityProvider.CurrentUser.Name)
                 ' Handlers are attached before Show, so closing and arranging work from the first
                 ' moment.
                 AddHandler oRepWin.FormClosing, AddressOf ReportFormClosing
@@ -346,7 +346,7 @@ Partial Public Class ParkMain
     ''' <summary>
     ''' Get the related versions or actual
     ''' </summary>
-    Private Function GetRelatedVersionsOrActual(ByVal ds As TORTERIODataSource, ByVal SrcVersions As String, ByVal BerId As Integer, ByVal RKVId As String) As String
+    Private Function GetRelatedVersionsOrActual(ByVal ds As ISHDataSource, ByVal SrcVersions As String, ByVal BerId As Integer, ByVal RKVId As String) As String
         Dim DestVersIDs As String = ""
         Dim dtR As DataTable = FMVersionLayer.GetVersionRealtionsDestinations(ds, SrcVersions, BerId)
         ' Related destination versions take priority. Only if none exist do the BESTAND versions

@@ -3,14 +3,14 @@
 Option Explicit On
 
 
-Imports TORTERIO.XMLStructure
-Imports TORTERIO.PlugInLib
+Imports ISH.XMLStructure
+Imports ISH.PlugInLib
 
 
 #End Region
 
 Partial Public Class ParkMain
-    Inherits TORTERIO.PlugInLib.AbstractPlugInUC
+    Inherits ISH.PlugInLib.AbstractPlugInUC
 
 
 #Region "Properties"
@@ -35,7 +35,7 @@ Partial Public Class ParkMain
         ' Every row of z_parkplatz is read with no filter. Nothing checks for records that already
         ' exist, so each run inserts the whole set again.
         sqlStr = "select * from z_parkplatz"
-        Dim tablePark As DataTable = TORTERIO.BLL.FMParkplatzLayer.SelectStatement(m_datasource, "", "", sqlStr)
+        Dim tablePark As DataTable = ISH.BLL.FMParkplatzLayer.SelectStatement(m_datasource, "", "", sqlStr)
         For Each row As DataRow In tablePark.Rows
             Dim dst_id As String
             ' A null dst_id becomes 0. It is written unquoted, like bw_id, so both must hold
@@ -47,11 +47,11 @@ Partial Public Class ParkMain
             ' The current user is stored as both creator and last changer. Both timestamps come
             ' from the database server's GetDate(), not the client clock.
             sqlStr += SqlText(row("per_dvernr")) & "'," & m_UID & ",GetDate()," & m_UID & ",GetDate())"
-            TORTERIO.BLL.FMParkplatzLayer.ExecuteStatement(m_datasource, "", "", sqlStr)
+            ISH.BLL.FMParkplatzLayer.ExecuteStatement(m_datasource, "", "", sqlStr)
             ' The highest ID is read right after the insert. The fee rows below are tied to the
             ' new survey record through this value.
             sqlStr = "select max(id) as maxid from t_fm_parkplatzerhebung"
-            Dim tableMax As DataTable = TORTERIO.BLL.FMParkplatzLayer.SelectStatement(m_datasource, "", "", sqlStr)
+            Dim tableMax As DataTable = ISH.BLL.FMParkplatzLayer.SelectStatement(m_datasource, "", "", sqlStr)
             Dim maxID As Integer = CInt(tableMax.Rows(0)("maxid"))
 
             ' Vergebührungen eintragen
@@ -63,37 +63,37 @@ Partial Public Class ParkMain
                 ' CStr uses the current culture, which may give a decimal comma. SQL needs a dot,
                 ' so 12,5 is written as 12.5.
                 sqlStr += " values(" & maxID & ",1," & row("anzahl") & "," & Replace(CStr(row("kosten")), ",", ".") & ",'" & SqlText(row("kosten_beschr")) & "'," & m_UID & ",GetDate()," & m_UID & ",GetDate())"
-                TORTERIO.BLL.FMParkplatzLayer.ExecuteStatement(m_datasource, "", "", sqlStr)
+                ISH.BLL.FMParkplatzLayer.ExecuteStatement(m_datasource, "", "", sqlStr)
             End If
 
             If Not row("anzahl2") = 0 OrElse Not row("kosten2") = 0 OrElse Not row("kosten_beschr2").ToString = String.Empty Then
                 sqlStr = "insert into t_fm_parkplatzerhebung_vergebuehrungen(erhebungsID,QID,anzahl,kosten,beschreibung,cruid,crdat,chuid,chdat) "
                 sqlStr += " values(" & maxID & ",2," & row("anzahl2") & "," & Replace(CStr(row("kosten2")), ",", ".") & ",'" & SqlText(row("kosten_beschr2")) & "'," & m_UID & ",GetDate()," & m_UID & ",GetDate())"
-                TORTERIO.BLL.FMParkplatzLayer.ExecuteStatement(m_datasource, "", "", sqlStr)
+                ISH.BLL.FMParkplatzLayer.ExecuteStatement(m_datasource, "", "", sqlStr)
             End If
 
             If Not row("anzahl3") = 0 OrElse Not row("kosten3") = 0 OrElse Not row("kosten_beschr3").ToString = String.Empty Then
                 sqlStr = "insert into t_fm_parkplatzerhebung_vergebuehrungen(erhebungsID,QID,anzahl,kosten,beschreibung,cruid,crdat,chuid,chdat) "
                 sqlStr += " values(" & maxID & ",3," & row("anzahl3") & "," & Replace(CStr(row("kosten3")), ",", ".") & ",'" & SqlText(row("kosten_beschr3")) & "'," & m_UID & ",GetDate()," & m_UID & ",GetDate())"
-                TORTERIO.BLL.FMParkplatzLayer.ExecuteStatement(m_datasource, "", "", sqlStr)
+                ISH.BLL.FMParkplatzLayer.ExecuteStatement(m_datasource, "", "", sqlStr)
             End If
 
             If Not row("anzahl4") = 0 OrElse Not row("kosten4") = 0 OrElse Not row("kosten_beschr4").ToString = String.Empty Then
                 sqlStr = "insert into t_fm_parkplatzerhebung_vergebuehrungen(erhebungsID,QID,anzahl,kosten,beschreibung,cruid,crdat,chuid,chdat) "
                 sqlStr += " values(" & maxID & ",4," & row("anzahl4") & "," & Replace(CStr(row("kosten4")), ",", ".") & ",'" & SqlText(row("kosten_beschr4")) & "'," & m_UID & ",GetDate()," & m_UID & ",GetDate())"
-                TORTERIO.BLL.FMParkplatzLayer.ExecuteStatement(m_datasource, "", "", sqlStr)
+                ISH.BLL.FMParkplatzLayer.ExecuteStatement(m_datasource, "", "", sqlStr)
             End If
 
             If Not row("anzahl5") = 0 OrElse Not row("kosten5") = 0 OrElse Not row("kosten_beschr5").ToString = String.Empty Then
                 sqlStr = "insert into t_fm_parkplatzerhebung_vergebuehrungen(erhebungsID,QID,anzahl,kosten,beschreibung,cruid,crdat,chuid,chdat) "
                 sqlStr += " values(" & maxID & ",5," & row("anzahl5") & "," & Replace(CStr(row("kosten5")), ",", ".") & ",'" & SqlText(row("kosten_beschr5")) & "'," & m_UID & ",GetDate()," & m_UID & ",GetDate())"
-                TORTERIO.BLL.FMParkplatzLayer.ExecuteStatement(m_datasource, "", "", sqlStr)
+                ISH.BLL.FMParkplatzLayer.ExecuteStatement(m_datasource, "", "", sqlStr)
             End If
 
             If Not row("anzahl6") = 0 OrElse Not row("kosten6") = 0 OrElse Not row("kosten_beschr6").ToString = String.Empty Then
                 sqlStr = "insert into t_fm_parkplatzerhebung_vergebuehrungen(erhebungsID,QID,anzahl,kosten,beschreibung,cruid,crdat,chuid,chdat) "
                 sqlStr += " values(" & maxID & ",6," & row("anzahl6") & "," & Replace(CStr(row("kosten6")), ",", ".") & ",'" & SqlText(row("kosten_beschr6")) & "'," & m_UID & ",GetDate()," & m_UID & ",GetDate())"
-                TORTERIO.BLL.FMParkplatzLayer.ExecuteStatement(m_datasource, "", "", sqlStr)
+                ISH.BLL.FMParkplatzLayer.ExecuteStatement(m_datasource, "", "", sqlStr)
             End If
 
 
@@ -141,7 +141,7 @@ Partial Public Class ParkMain
     End Sub
 
     Private Sub cmdHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        TORTERIO.PlugInLib.PlugInManager.ShowHelp(Me, "ms-its:hilfesystem.chm::/Parkplatzmanagement.chm::/Parkplatzmanagement.htm#ParkUeberschrift")
+        ISH.PlugInLib.PlugInManager.ShowHelp(Me, "ms-its:hilfesystem.chm::/Parkplatzmanagement.chm::/Parkplatzmanagement.htm#ParkUeberschrift")
     End Sub
 
     Private Sub dgParkplatz_CellFormatting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles dgParkplatz.CellFormatting
@@ -156,7 +156,7 @@ Partial Public Class ParkMain
             End If
         Catch ex As Exception
             ' The error is shown and not thrown again, so the grid keeps painting the other cells.
-            TORTERIO.LogHandler.ShowError(GetType(ParkMain), "Fehler beim Formatieren der Zeilen" & ex.Message, ex)
+            ISH.LogHandler.ShowError(GetType(ParkMain), "Fehler beim Formatieren der Zeilen" & ex.Message, ex)
         End Try
 
     End Sub
