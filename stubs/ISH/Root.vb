@@ -1,0 +1,94 @@
+' Stand-in for the host: the host's root library (namespace ISH) - error log, published property values,
+' the themed grid / list view / tool strip, the theme colours and the selection list type.
+Imports System.Diagnostics
+
+Namespace ISH
+
+    ''' <summary>Error and warning output of the host: errors in a message box, warnings as a trace line.</summary>
+    Public Class LogHandler
+
+        Public Shared Sub ShowError(source As Type, message As String, ex As Exception)
+            ShowError(source, message, If(source Is Nothing, "Fehler", source.Name), ex)
+        End Sub
+
+        Public Shared Sub ShowError(source As Type, message As String, caption As String, ex As Exception)
+            Dim text As String = message
+            If ex IsNot Nothing Then text &= vbCrLf & vbCrLf & ex.Message
+            Trace.WriteLine("ERROR " & If(source Is Nothing, "", source.FullName) & ": " & text.Replace(vbCrLf, " "))
+            MsgBox(text, MsgBoxStyle.Critical, caption)
+        End Sub
+
+        Public Shared Sub LogWarn(source As Type, message As String)
+            Dim line As String = "WARN " & If(source Is Nothing, "", source.FullName) & ": " & message
+            Console.Error.WriteLine(line)
+            Trace.WriteLine(line)
+        End Sub
+
+    End Class
+
+    ''' <summary>One value a data provider publishes for a drawing element.</summary>
+    Public Class PropertyValue
+
+        Public ReadOnly Property Name As String
+        Public ReadOnly Property Value As Object
+        Public ReadOnly Property DisplayName As String
+        Public ReadOnly Property Category As String
+        Public ReadOnly Property TypeName As String
+
+        ''' <param name="unused">never passed by the callers</param>
+        Public Sub New(name As String, value As Object, displayName As String, category As String,
+                       Optional unused As Object = Nothing, Optional typeName As String = Nothing)
+            Me.Name = name
+            Me.Value = value
+            Me.DisplayName = displayName
+            Me.Category = category
+            Me.TypeName = typeName
+        End Sub
+
+        Public Overrides Function ToString() As String
+            Return DisplayName & ": " & Convert.ToString(Value)
+        End Function
+
+    End Class
+
+    Public Class ISH_DataGridView
+        Inherits DataGridView
+    End Class
+
+    Public Class ISH_ListView
+        Inherits ListView
+    End Class
+
+    Public Class ISHToolStrip
+        Inherits ToolStrip
+
+        Public Sub New()
+            MyBase.New(New ToolStripItem() {})
+        End Sub
+    End Class
+
+End Namespace
+
+Namespace ISH.ISH_Theming
+
+    Public Class Theming
+
+        Public Shared ReadOnly Property CurrentTheme As New ThemeColors()
+
+    End Class
+
+    Public Class ThemeColors
+        Public Property AccentColor As Color = Color.FromArgb(0, 102, 153)
+        Public Property InfoColor As Color = Color.FromArgb(255, 255, 225)
+    End Class
+
+End Namespace
+
+Namespace ISH.ISHCollections
+
+    ''' <summary>The list of selected drawing elements (ISHGBase) handed to the plug-in.</summary>
+    Public Class ISHHashArrayList
+        Inherits ArrayList
+    End Class
+
+End Namespace
