@@ -14,7 +14,7 @@ export ISH_DB="Host=localhost;Port=5432;Database=parkman_test;Username=parkman;P
 runner=$(ls -d ~/.nuget/packages/nunit.consolerunner/3.16.3/tools/nunit3-console.exe)
 out=$(mktemp)
 status=0
-mono "$runner" tests/GarlaRen.Tests/bin/Debug/net48/GarlaRen.Tests.dll --noresult "$@" | tee "$out" || status=$?
+mono "$runner" tests/GarlaRen.Tests/bin/Debug/net48/GarlaRen.Tests.dll --noresult --workers=1 "$@" | tee "$out" || status=$?
 # The plain closing line: "N passed, N failed".
 sed -n 's/.*Test Count: [0-9]*, Passed: \([0-9]*\), Failed: \([0-9]*\).*/\1 passed, \2 failed/p' "$out" | tail -1
 rm -f "$out"
