@@ -36,6 +36,8 @@ INSERT INTO T_FMS_PERSON (PNR, DVERNR, FNAM, VNAM, IDENT, DSTNRK, DSTNRZK, PERST
  ('1009', '01', 'Steiner', 'Paul', 'Steiner, Paul', 'B9', 'B9', 10, NULL, false),
  ('9001', '00', 'Extern', 'Fritz', 'Extern, Fritz', NULL, NULL, 90, NULL, true);
 
+UPDATE T_FMS_PERSON SET ABWVON = localtimestamp - interval '10 days', ABWBIS = localtimestamp + interval '60 days' WHERE PNR = '1003';
+
 INSERT INTO T_telvz_vwMitarbeiterErw (ID, EMAIL, KLAPPE) VALUES
  (1001, 'anna.maier@example.org', '1201'),
  (1002, 'karl.huber@example.org', '1202'),

@@ -47,6 +47,7 @@ CREATE TABLE T_FMS_PERSON (
     DSTNRK varchar(20), DSTNRZK varchar(20),
     PERSTYPE integer,                      -- 10 = permanent space holder
     AUSDT timestamp,                       -- leaving date
+    ABWVON timestamp, ABWBIS timestamp,    -- absence from / to
     EXTERN boolean NOT NULL DEFAULT false, -- external user (not from personnel data)
     PRIMARY KEY (PNR, DVERNR)
 );

@@ -6,7 +6,7 @@ cd "$(dirname "$0")/.."
 dotnet build tests/GarlaRen.Tests/GarlaRen.Tests.vbproj -c Debug -nologo -v q
 bash db/create.sh parkman_test
 if [ -z "${DISPLAY:-}" ]; then
-  pgrep -x Xvfb >/dev/null || { Xvfb :99 -screen 0 1280x1024x24 >/dev/null 2>&1 & sleep 2; }
+  pgrep -f "Xvfb :99" >/dev/null || { Xvfb :99 -screen 0 1280x1024x24 >/dev/null 2>&1 & sleep 2; }
   export DISPLAY=:99
 fi
 export MONO_IOMAP=all

@@ -13,7 +13,7 @@ bash db/create.sh "$db" demo
 [ "$db" = parkman ] || export ISH_DB=${ISH_DB:-"Host=localhost;Port=5432;Database=$db;Username=parkman;Password=parkman"}
 if [ -z "${DISPLAY:-}" ]; then
   export DISPLAY=:99
-  pgrep -x Xvfb >/dev/null || { Xvfb :99 -screen 0 1280x1024x24 & sleep 2; }
+  pgrep -f "Xvfb :99" >/dev/null || { Xvfb :99 -screen 0 1280x1024x24 & sleep 2; }
 fi
 export MONO_IOMAP=all
 exec mono "$art/bin/Host/debug/Host.exe" "$art/bin/GarlaRen/debug/GarlaRen.dll" "$art/bin/Host/debug/demo-drawing.txt"

@@ -112,7 +112,7 @@ Namespace ISH.BLL
                 "p.KENNZ01, p.KENNZ02, p.KENNZ03, s.BEZ, s.TYP, t.BEZ AS TYPBEZ, coalesce(z.RKV_ID, '') AS RKV_ID, " &
                 "a.NAME_KURZ, a.FILTER_DSTNRK, v.VERSION AS ""Version"", v.NAME AS ""VersName"", p.PFREI, f.PERSTYPE, " &
                 "coalesce(p.DSTNRK, '') AS DSTNRK, coalesce(p.DSTNRZK, '') AS DSTNRZK, f.DSTNRK AS IPA_DSTNRK, " &
-                "f.DSTNRZK AS IPA_DSTNRZK, f.PNR AS IPA_PNR, p.PNR, p.DVERNR, p.FNAM, p.VNAM " &
+                "f.DSTNRZK AS IPA_DSTNRZK, f.PNR AS IPA_PNR, f.ABWVON, f.ABWBIS, p.PNR, p.DVERNR, p.FNAM, p.VNAM " &
                 "FROM T_FM_PARKPLATZ p JOIN T_FM_ABTEILUNG a ON a.ID = p.ABT_ID JOIN T_FM_VERSION v ON v.ID = p.VERSION_ID " &
                 "LEFT JOIN T_FM_PARKPLATZ_STAMM s ON s.VERSION_ID = p.VERSION_ID AND s.PNUM = p.PNUM " &
                 "LEFT JOIN T_FM_PARKPLATZTYP t ON t.ID = s.TYP " &
