@@ -188,8 +188,9 @@ Public Class ParkAddTyp
 
     Private Sub dgAbt_CellValidating(sender As Object, e As DataGridViewCellValidatingEventArgs) Handles dgAbt.CellValidating
         If e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 Then
-            ' Appending "" lets a cell holding Nothing compare equal to String.Empty.
-            If dgAbt.Columns(e.ColumnIndex).Name = colTyp.Name AndAlso dgAbt.Rows(e.RowIndex).Cells(e.ColumnIndex).Value & "" = String.Empty Then
+            ' The typed text (FormattedValue) is checked: the cell's Value still holds the old name
+            ' here. Appending "" lets Nothing compare equal to String.Empty.
+            If dgAbt.Columns(e.ColumnIndex).Name = colTyp.Name AndAlso e.FormattedValue & "" = String.Empty Then
                 MsgBox("Typ darf nicht leer sein!", MsgBoxStyle.Exclamation, "Typ...")
                 e.Cancel = True
             End If

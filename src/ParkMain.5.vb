@@ -265,8 +265,8 @@ Partial Public Class ParkMain
             End If
 
         Next
-        Me.cmdSaveParkGridChanges.Enabled = dgParkplatz.SelectedCells.Count > 1
-        Me.cmdCancelParkGridCahnges.Enabled = dgParkplatz.SelectedCells.Count > 1
+        Me.cmdSaveParkGridChanges.Enabled = dgParkplatz.SelectedCells.Count > 0
+        Me.cmdCancelParkGridCahnges.Enabled = dgParkplatz.SelectedCells.Count > 0
     End Sub
 
     Private Sub mnuTextBemerkung_DropDownItemClicked(sender As Object, e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles mnuTextBemerkung.DropDownItemClicked
@@ -280,8 +280,8 @@ Partial Public Class ParkMain
             End If
 
         Next
-        Me.cmdSaveParkGridChanges.Enabled = dgParkplatz.SelectedCells.Count > 1
-        Me.cmdCancelParkGridCahnges.Enabled = dgParkplatz.SelectedCells.Count > 1
+        Me.cmdSaveParkGridChanges.Enabled = dgParkplatz.SelectedCells.Count > 0
+        Me.cmdCancelParkGridCahnges.Enabled = dgParkplatz.SelectedCells.Count > 0
     End Sub
 
     Private Sub cmdReports_Click(sender As Object, e As EventArgs)

@@ -53,6 +53,25 @@ Namespace ISH
 
     Public Class ISH_DataGridView
         Inherits DataGridView
+
+        ''' <summary>Removing a bound row deletes its DataRow, as the host's grid does on .NET (Mono drops only the grid row).</summary>
+        Protected Overrides Function CreateRowsInstance() As DataGridViewRowCollection
+            Return New BoundRowCollection(Me)
+        End Function
+
+        Private Class BoundRowCollection
+            Inherits DataGridViewRowCollection
+
+            Public Sub New(grid As DataGridView)
+                MyBase.New(grid)
+            End Sub
+
+            Public Overrides Sub Remove(row As DataGridViewRow)
+                Dim item As DataRowView = TryCast(row.DataBoundItem, DataRowView)
+                If item IsNot Nothing AndAlso (item.Row.RowState And (DataRowState.Deleted Or DataRowState.Detached)) = 0 Then item.Delete()
+                If Contains(row) Then MyBase.Remove(row)
+            End Sub
+        End Class
     End Class
 
     Public Class ISH_ListView

@@ -127,29 +127,6 @@ Public MustInherit Class PlugInTest
         Loop
     End Sub
 
-    ''' <summary>Drops a row on a row of a grid as a drag from the plug-in's MouseDown would: DragEnter, DragOver,
-    ''' DragDrop with the row as data, the mouse on the target row (screen coordinates), and the key state
-    ''' (8 = Ctrl, 32 = Alt).</summary>
-    Protected Sub DropOn(grid As DataGridView, data As DataRow, allowed As DragDropEffects, targetRow As Integer, Optional keyState As Integer = 0)
-        Dim x As Integer = 0, y As Integer = 0
-        Dim origin As Point = grid.Parent.PointToScreen(grid.Location)
-        If targetRow >= 0 Then
-            grid.FirstDisplayedScrollingRowIndex = targetRow
-            Dim col As Integer = grid.Columns.GetFirstColumn(DataGridViewElementStates.Visible).Index
-            Dim rect As Rectangle = grid.GetCellDisplayRectangle(col, targetRow, False)
-            x = origin.X + rect.X + rect.Width \ 2
-            y = origin.Y + rect.Y + rect.Height \ 2
-        Else
-            x = origin.X + 2
-            y = origin.Y + grid.Height - 2
-        End If
-        Dim args As New DragEventArgs(New DataObject(data), keyState, x, y, allowed, DragDropEffects.None)
-        Raise(grid, "OnDragEnter", args)
-        Raise(grid, "OnDragOver", args)
-        Raise(grid, "OnDragDrop", args)
-        Application.DoEvents()
-    End Sub
-
     ''' <summary>The data row behind a grid row.</summary>
     Protected Shared Function RowOf(grid As DataGridView, index As Integer) As DataRow
         Return CType(grid.Rows(index).DataBoundItem, DataRowView).Row

@@ -209,12 +209,12 @@ Namespace ISH.BLL
                 "FROM T_FM_PARKPLATZ WHERE ROW_ID = @r RETURNING ROW_ID", "p", pnum, "u", uid, "r", rowId).Rows.Count > 0
         End Function
 
-        ''' <summary>Empties the row's user data so that it stands for a free space. A row that is not the space's only row
-        ''' (or a pool row) is deleted instead, so a space never holds a free row beside its users.</summary>
+        ''' <summary>Empties the row's user data so that it stands for a free space, also on a shared space (callers delete
+        ''' or move a sharing row instead, or free the main row and then delete the others); a pool row is deleted.</summary>
         Public Shared Function ParkMakeFree(ds As ISHDataSource, rowId As Integer, uid As Integer) As Boolean
             Dim row As DataRow = GetRow(ds, rowId)
             If row Is Nothing Then Return False
-            If CInt(row("PNUM")) <= 0 OrElse IsParkplatzSharing(ds, CInt(row("PNUM")), CInt(row("VERSION_ID"))) Then Return DeletePark(ds, rowId)
+            If CInt(row("PNUM")) <= 0 Then Return DeletePark(ds, rowId)
             Return Run(ds, "UPDATE T_FM_PARKPLATZ SET PFREI = true, PNR = '', DVERNR = '', FNAM = NULL, VNAM = NULL, IDENT = @id, " &
                 "DSTNRK = NULL, DSTNRZK = NULL, UABTEILUNG = NULL, BEMERKUNG = NULL, KENNZ01 = NULL, KENNZ02 = NULL, KENNZ03 = NULL, " &
                 "CHUID = @u, CHDAT = localtimestamp WHERE ROW_ID = @r RETURNING ROW_ID", "id", FreeIdent, "u", uid, "r", rowId).Rows.Count > 0
