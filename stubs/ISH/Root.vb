@@ -54,7 +54,8 @@ Namespace ISH
     Public Class ISH_DataGridView
         Inherits DataGridView
 
-        ''' <summary>Removing a bound row deletes its DataRow, as the host's grid does on .NET (Mono drops only the grid row).</summary>
+        ''' <summary>Removing a bound row deletes its DataRow, as the host's grid does on .NET (Mono drops only the grid row;
+        ''' Mono's own list-change and Delete-key paths do not come through Remove).</summary>
         Protected Overrides Function CreateRowsInstance() As DataGridViewRowCollection
             Return New BoundRowCollection(Me)
         End Function
