@@ -382,6 +382,8 @@ Public Class PARKDataProvider
                     Dim Abts As String = Join(strA, ", ")
                     value = New ISH.PropertyValue(PKAbts, Abts, PDAbts, ParkCat, , strType)
                     itemValues.Add(value.Name, value)
+                    value = New ISH.PropertyValue(PKAbt, "**MB**", PDAbt, ParkCat, , strType)
+                    itemValues.Add(value.Name, value)
                 End If
 
                 value = New ISH.PropertyValue(PKPNum, dat("PNUM"), PDPNum, ParkCat, , strType)

@@ -79,6 +79,17 @@ Public Class HostTests
         Assert.That(Published(v, "PARKManPNum") & "|" & Published(v, "PARKManAbt") & "|" & Published(v, "PARKManTyp") & "|" &
                     Published(v, "Kennzeichen_01") & "|" & Published(v, "PARKManVersName"), [Is].EqualTo("1|VW|PKW|L|Bestand"))
         Assert.That(Host.PublishedValues(Elem2), [Is].Null)
+        ' a space with users of two departments: each of its elements gets the departments and the marker
+        Query("UPDATE T_FM_PARKPLATZ SET ABT_ID = 2 WHERE PNR = '1002'")
+        Query("INSERT INTO T_FM_PARKPLATZ_ZUWEISUNG (VERSION_ID, PNUM, RKV_ID) VALUES (1, 3, '" & Elem2 & "')")
+        Query("INSERT INTO T_FM_PARKPLATZ (VERSION_ID, PNUM, ABT_ID, IDENT, PNR) VALUES (1, 3, 2, 'Wagner, Maria', '1005')")
+        Host.PublishAll()
+        For Each element As String In {Elem1, Elem2}
+            v = Host.PublishedValues(element)
+            Assert.That(Published(v, "PARKManAbt") & "|" & Published(v, "PARKManAbts"), Does.StartWith("**MB**|").And.Contain("TE").And.Contain("VW"), element)
+        Next
+        Query("DELETE FROM T_FM_PARKPLATZ_ZUWEISUNG WHERE PNUM = 3")
+        Query("DELETE FROM T_FM_PARKPLATZ WHERE PNR = '1005'")
         ' the links change in the database; the host's PublishAll reads them from the drawing's elements
         Query("UPDATE T_FM_PARKPLATZ_ZUWEISUNG SET PNUM = 3, RKV_ID = '" & Elem2 & "'")
         Host.PublishAll()
