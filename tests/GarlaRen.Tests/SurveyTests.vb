@@ -200,9 +200,8 @@ Public Class SurveyTests
         Assert.That(picked, [Is].EqualTo("1003 True False"))
         Dim lines As DataTable = Query("SELECT QID, ANZAHL, KOSTEN FROM T_FM_PARKPLATZERHEBUNG_VERGEBUEHRUNGEN WHERE ERHEBUNGSID = 1 ORDER BY ID")
         Assert.That(lines.Rows.Cast(Of DataRow).Select(Function(l) String.Join("/", l.ItemArray)), [Is].EqualTo({"1/12/25.50", "4/2/80.00"}))
-        ' DST_ID is not checked: on Mono the combo does not match the text "1" to the Dienststelle's integer ID (.NET converts it).
-        Dim s As DataRow = Query("SELECT VNAM, FNAM, PNR FROM T_FM_PARKPLATZERHEBUNG WHERE ID = 1").Rows(0)
-        Assert.That(s.ItemArray, [Is].EqualTo(New Object() {"Eva", "Berger", ""}))
+        Dim s As DataRow = Query("SELECT VNAM, FNAM, PNR, DST_ID FROM T_FM_PARKPLATZERHEBUNG WHERE ID = 1").Rows(0)
+        Assert.That(s.ItemArray, [Is].EqualTo(New Object() {"Eva", "Berger", "", 1}))
     End Sub
 
     <Test>

@@ -370,7 +370,8 @@ Namespace ISH.BLL
         End Function
 
         Public Shared Function GetAllDienststellen(ds As ISHDataSource) As DataTable
-            Return ds.RunQuery("SELECT ID, DNAME AS ""Dname"" FROM T_FM_DIENSTSTELLE ORDER BY DNAME")
+            ' ID as text: BogenEdit selects it by DST_ID.ToString, and CInt reads it back.
+            Return ds.RunQuery("SELECT CAST(ID AS varchar) AS ID, DNAME AS ""Dname"" FROM T_FM_DIENSTSTELLE ORDER BY DNAME")
         End Function
 
         Public Shared Function GetAllParkplatzerhebungsdaten(ds As ISHDataSource, bogenId As Integer) As DataTable
