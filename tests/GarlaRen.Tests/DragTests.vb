@@ -28,12 +28,6 @@ Public Class DragTests
         Return RowOf(Spaces, IndexOf(Spaces, "PNUM", pnum))
     End Function
 
-    ''' <summary>The department's rows in the database: "pnum:ident" ordered.</summary>
-    Private Shared Function Users() As String
-        Dim dt As DataTable = Query("SELECT PNUM, IDENT FROM T_FM_PARKPLATZ WHERE VERSION_ID = 1 AND ABT_ID = 1 ORDER BY PNUM, IDENT")
-        Return String.Join("|", dt.Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString & ":" & r(1).ToString))
-    End Function
-
     ''' <summary>Drags the row onto the space of that number (or row 0) as the plug-in's DoDragDrop would: DragEnter,
     ''' DragOver, then DragDrop (or DragLeave); returns the tooltip text DragOver showed; each drag a pixel further
     ''' right, as the tooltip is redrawn only where the mouse moved.</summary>

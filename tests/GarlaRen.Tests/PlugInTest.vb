@@ -140,6 +140,12 @@ Public MustInherit Class PlugInTest
         Return -1
     End Function
 
+    ''' <summary>Department 1's rows of version 1 in the database: "pnum:ident" ordered.</summary>
+    Protected Shared Function Users() As String
+        Dim dt As DataTable = Query("SELECT PNUM, IDENT FROM T_FM_PARKPLATZ WHERE VERSION_ID = 1 AND ABT_ID = 1 ORDER BY PNUM, IDENT")
+        Return String.Join("|", dt.Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString & ":" & r(1).ToString))
+    End Function
+
     ''' <summary>Rows of a query on the test database.</summary>
     Protected Shared Function Query(sql As String) As DataTable
         Return Db.RunQuery(sql)

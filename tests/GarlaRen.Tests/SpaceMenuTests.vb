@@ -41,12 +41,6 @@ Public Class SpaceMenuTests
         Return Ctl(Of Object)(item)
     End Function
 
-    ''' <summary>The department's rows in the database: "pnum:ident" ordered.</summary>
-    Private Shared Function Users() As String
-        Dim dt As DataTable = Query("SELECT PNUM, IDENT FROM T_FM_PARKPLATZ WHERE VERSION_ID = 1 AND ABT_ID = 1 ORDER BY PNUM, IDENT")
-        Return String.Join("|", dt.Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString & ":" & r(1).ToString))
-    End Function
-
     <Test>
     Public Sub EditedCellsSavedOrCancelled()
         Open()
