@@ -15,10 +15,6 @@ Namespace ISH.ISH2DEngine.ISHGraphObjects
             Me.GewerkID = gewerkId
         End Sub
 
-        Public Overrides Function ToString() As String
-            Return RKVId & "  (Gewerk " & GewerkID & ")"
-        End Function
-
     End Class
 
 End Namespace

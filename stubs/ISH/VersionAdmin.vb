@@ -30,7 +30,7 @@ Namespace ISH.BLL
         Private ReadOnly m_BerId As Integer
         Private ReadOnly m_RkvId As String
         Private m_Versions As DataTable
-        Private m_AllowNew, m_AllowDelete, m_AllowCopy, m_AllowBestand, m_AllowEdit, m_BerIdSelectable, m_RKVIdSelectable As Boolean
+        Private m_AllowNew, m_AllowDelete, m_AllowBestand, m_AllowEdit As Boolean
 
         Public Sub New(ds As ISHDataSource, berId As Integer, rkvId As String)
             m_ds = ds
@@ -139,13 +139,6 @@ Namespace ISH.BLL
         End Property
 
         Public Property AllowCopy As Boolean Implements IFMVersionView.AllowCopy
-            Get
-                Return m_AllowCopy
-            End Get
-            Set(value As Boolean)
-                m_AllowCopy = value
-            End Set
-        End Property
 
         Public Property AllowBestand As Boolean Implements IFMVersionView.AllowBestand
             Get
@@ -166,22 +159,8 @@ Namespace ISH.BLL
         End Property
 
         Public Property BerIdSelectable As Boolean Implements IFMVersionView.BerIdSelectable
-            Get
-                Return m_BerIdSelectable
-            End Get
-            Set(value As Boolean)
-                m_BerIdSelectable = value
-            End Set
-        End Property
 
         Public Property RKVIdSelectable As Boolean Implements IFMVersionView.RKVIdSelectable
-            Get
-                Return m_RKVIdSelectable
-            End Get
-            Set(value As Boolean)
-                m_RKVIdSelectable = value
-            End Set
-        End Property
 
     End Class
 
