@@ -54,6 +54,59 @@ Namespace ISH
     Public Class ISH_DataGridView
         Inherits DataGridView
 
+        Public Sub New()
+            RowTemplate = New StyledRow()
+        End Sub
+
+        ''' <summary>A row's inherited style as on .NET: the grid's DefaultCellStyle (its Font falling back to the grid's Font)
+        ''' with the row's own DefaultCellStyle over it (Mono gives the row's own style alone). The template's own style stays
+        ''' unset: Mono's rows would share it.</summary>
+        Private Class StyledRow
+            Inherits DataGridViewRow
+
+            Public Overrides ReadOnly Property InheritedStyle As DataGridViewCellStyle
+                Get
+                    If DataGridView Is Nothing OrElse Index < 0 Then Return MyBase.InheritedStyle
+                    Dim style As New DataGridViewCellStyle(DataGridView.DefaultCellStyle)
+                    If style.Font Is Nothing Then style.Font = DataGridView.Font
+                    If HasDefaultCellStyle Then style.ApplyStyle(DefaultCellStyle)
+                    Return style
+                End Get
+            End Property
+        End Class
+
+        ''' <summary>The drag events get the KeyState that .NET gives (modifier keys and mouse buttons held; Mono's drags
+        ''' give 0), and the Effect their handlers set goes back to the drag.</summary>
+        Protected Overrides Sub OnDragEnter(e As DragEventArgs)
+            Dim args As DragEventArgs = WithKeyState(e)
+            MyBase.OnDragEnter(args)
+            e.Effect = args.Effect
+        End Sub
+
+        Protected Overrides Sub OnDragOver(e As DragEventArgs)
+            Dim args As DragEventArgs = WithKeyState(e)
+            MyBase.OnDragOver(args)
+            e.Effect = args.Effect
+        End Sub
+
+        Protected Overrides Sub OnDragDrop(e As DragEventArgs)
+            Dim args As DragEventArgs = WithKeyState(e)
+            MyBase.OnDragDrop(args)
+            e.Effect = args.Effect
+        End Sub
+
+        Private Shared Function WithKeyState(e As DragEventArgs) As DragEventArgs
+            If e.KeyState <> 0 Then Return e
+            Dim state As Integer = 0
+            If (Control.MouseButtons And Windows.Forms.MouseButtons.Left) <> 0 Then state = state Or 1
+            If (Control.MouseButtons And Windows.Forms.MouseButtons.Right) <> 0 Then state = state Or 2
+            If (Control.ModifierKeys And Keys.Shift) <> 0 Then state = state Or 4
+            If (Control.ModifierKeys And Keys.Control) <> 0 Then state = state Or 8
+            If (Control.MouseButtons And Windows.Forms.MouseButtons.Middle) <> 0 Then state = state Or 16
+            If (Control.ModifierKeys And Keys.Alt) <> 0 Then state = state Or 32
+            Return New DragEventArgs(e.Data, state, e.X, e.Y, e.AllowedEffect, e.Effect)
+        End Function
+
         ''' <summary>Removing a bound row deletes its DataRow, as the host's grid does on .NET (Mono drops only the grid row;
         ''' Mono's own list-change and Delete-key paths do not come through Remove).</summary>
         Protected Overrides Function CreateRowsInstance() As DataGridViewRowCollection

@@ -16,10 +16,11 @@ Public Class DragTests
         Persons = Ctl(Of DataGridView)("dgParkUser")
     End Sub
 
-    ''' <summary>The person's row in the person list, as dgParkUser_MouseDown hands it to DoDragDrop.</summary>
+    ''' <summary>The person's row in the person list, as dgParkUser_MouseDown hands it to DoDragDrop: only from a row whose Tag is set.</summary>
     Private Function Person(ident As String) As DataRow
         Dim i As Integer = IndexOf(Persons, "IDENT", ident)
         Assert.That(i, [Is].GreaterThan(1), ident & " in the person list")
+        Assert.That(Persons.Rows(i).Tag, [Is].Not.Null, ident & " can be dragged")
         Return RowOf(Persons, i)
     End Function
 

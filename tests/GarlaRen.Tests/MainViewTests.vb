@@ -103,6 +103,10 @@ Public Class MainViewTests
         Dim users As DataGridView = Ctl(Of DataGridView)("dgParkUser")
         Dim spaces As DataGridView = Ctl(Of DataGridView)("dgParkplatz")
         Assert.That(Idents(users), [Is].EqualTo({"Anz. Nutzer: 4", "Zusätzlicher Nutzer...", "Berger, Eva", "Huber, Karl", "Maier, Anna", "Schmid, Lisa"}))
+        ' The two entry rows bold; each person's row its own colour: green with a space, peach on space 0.
+        Assert.That(users.Rows(1).InheritedStyle.Font.Bold, [Is].True)
+        Assert.That(users.Rows(IndexOf(users, "IDENT", "Maier, Anna")).InheritedStyle.BackColor, [Is].EqualTo(Color.LightGreen))
+        Assert.That(users.Rows(IndexOf(users, "IDENT", "Schmid, Lisa")).InheritedStyle.BackColor, [Is].EqualTo(Color.PeachPuff))
         Assert.That(Ctl(Of ComboBox)("cmbUAbtParkUser").Items.Count, [Is].EqualTo(3))
         Assert.That(Ctl(Of ToolStripComboBox)("tscUAbtFilter").Items.Cast(Of String), [Is].EqualTo({"", "Buchhaltung", "Personal"}))
         Assert.That(Ctl(Of Label)("lblNoAbt").Visible, [Is].False)
