@@ -227,7 +227,8 @@ Partial Public Class ParkMain
 
     Private Sub FillInitData()
         ' AndAlso stops at the first failing check, and CheckRights needs the m_GeschossId
-        ' that CheckDrawingKeys sets. LoadHeader runs whether the checks pass or not.
+        ' that CheckDrawingKeys sets. The header is loaded on the first run only, whether the
+        ' checks pass or not.
         If CheckDrawingKeys() AndAlso CheckDataSources() Then
             CheckRights()
 
@@ -239,7 +240,7 @@ Partial Public Class ParkMain
             Me.m_DataProvider.PublishAllInternal(VersionID, AllowRead, True, "")
         End If
 
-        LoadHeader()
+        If m_Header Is Nothing Then LoadHeader()
     End Sub
 
     Private Sub FillComboAbt()

@@ -64,6 +64,8 @@ Public Class MainViewTests
     Public Sub ShowsErrorScreensForADrawingWithoutParkingObjectsAndAnUnknownDataSource()
         Start(HostProgram.DrawingOf("100001-001-001-001-001"))
         Assert.That(Ctl(Of Label)("lblNoKeyData").Visible, [Is].True)
+        Dim header As Control = Ctl(Of Panel)("panTop").Controls.OfType(Of ISH.PlugInLib.ucHeader).Single()
+        Assert.That(header.Controls.Find("cmdReport", True)(0).Enabled, [Is].False, "no reports without parking objects")
         Assert.That(Ctl(Of Panel)("panMain").Visible, [Is].False)
         CloseHost()
         Start(dataSourceName:="Anderes")
