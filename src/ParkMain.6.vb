@@ -165,6 +165,8 @@ Partial Public Class ParkMain
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
 
+        ' Report windows opened from the plug-in close with it.
+        If disposing Then CloseAllReportWindows()
         If disposing AndAlso components IsNot Nothing Then
             components.Dispose()
         End If

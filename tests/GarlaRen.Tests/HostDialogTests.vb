@@ -100,7 +100,7 @@ Public Class HostDialogTests
     End Sub
 
     <Test>
-    Public Sub Reports_OpenArrangeMinimizeRestore()
+    Public Sub Reports_OpenArrangeMinimizeRestoreCloseWithThePlugIn()
         Start()
         Host.SelectElements("100001-001-001-188-001", "100001-001-001-120-001")
         HeaderButton("cmdReport").PerformClick()
@@ -120,6 +120,9 @@ Public Class HostDialogTests
         Assert.That(reps.Select(Function(x) x.WindowState), [Is].All.EqualTo(FormWindowState.Normal))
         r.Close()
         Assert.That(Ctl(Of IDictionary)("m_ReportWindows").Count, [Is].EqualTo(1))
+        Host.ContainerForm.Close()
+        Application.DoEvents()
+        Assert.That(Application.OpenForms.OfType(Of FReports), [Is].Empty, "closed with the plug-in")
     End Sub
 
     <Test>
