@@ -87,6 +87,8 @@ Partial Public Class ParkMain
             For Each row As DataRow In NewDSH
                 dtMutterParkplatz.Rows.Remove(row)
             Next
+            ' The merged rows start unchanged, so only the user's edits are saved or rejected.
+            dtMutterParkplatz.AcceptChanges()
 
             ' The copy is edited through this grid, so its row changes must reach
             ' dtParkplatzRowChanging as well.

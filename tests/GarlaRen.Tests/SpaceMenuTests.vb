@@ -52,6 +52,8 @@ Public Class SpaceMenuTests
         Assert.That(save.Enabled, [Is].False)
         Assert.That(Query("SELECT BEZ FROM T_FM_PARKPLATZ_STAMM WHERE VERSION_ID = 1 AND PNUM = 2").Rows(0)(0), [Is].EqualTo("P2 neu"))
         Assert.That(Query("SELECT KENNZ01 FROM T_FM_PARKPLATZ WHERE PNR = '1003'").Rows(0)(0), [Is].EqualTo("LL"))
+        Assert.That(Query("SELECT UABTEILUNG FROM T_FM_PARKPLATZ WHERE PNUM = 1 ORDER BY IDENT").Rows.Cast(Of DataRow).Select(Function(r) r(0)),
+                    [Is].EqualTo({"Buchhaltung", "Personal"}), "the shared space's sub-departments as they were")
         Ctl(Of ToolStripButton)("tsbNutzerEdit").PerformClick()
         Edit(Cell("IDENT", "Berger, Eva", "colPP_Bemerk"), "Dienstwagen")
         Edit(Cell("IDENT", "Berger, Eva", "colPP_UAbt"), "Einkauf")
