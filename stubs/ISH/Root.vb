@@ -73,6 +73,63 @@ Namespace ISH
                 If Contains(row) Then MyBase.Remove(row)
             End Sub
         End Class
+
+        ''' <summary>Mono's OnMouseDown / OnMouseClick is handling a right click.</summary>
+        Private m_RightClick As Boolean
+        ''' <summary>Mono's OnMouseDown has reached the right-clicked cell: from there it changes no selection.</summary>
+        Private m_KeepSelection As Boolean
+
+        ''' <summary>A right click keeps the current cell and the selection and starts no edit, as the host's grid does on .NET
+        ''' (Mono makes the clicked cell current and the only one selected, and edits it when it was current already).</summary>
+        Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
+            m_RightClick = e.Button = MouseButtons.Right
+            MyBase.OnMouseDown(e)
+            m_RightClick = False
+            m_KeepSelection = False
+        End Sub
+
+        Protected Overrides Function SetCurrentCellAddressCore(columnIndex As Integer, rowIndex As Integer, setAnchorCellAddress As Boolean, validateCurrentCell As Boolean, throughMouseClick As Boolean) As Boolean
+            ' Only Mono's OnMouseDown passes throughMouseClick, after the MouseDown handlers have run.
+            If throughMouseClick AndAlso m_RightClick Then m_KeepSelection = True : Return True
+            Return MyBase.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, throughMouseClick)
+        End Function
+
+        Protected Overrides Sub SetSelectedCellCore(columnIndex As Integer, rowIndex As Integer, selected As Boolean)
+            If Not m_KeepSelection Then MyBase.SetSelectedCellCore(columnIndex, rowIndex, selected)
+        End Sub
+
+        Protected Overrides Sub SetSelectedRowCore(rowIndex As Integer, selected As Boolean)
+            If Not m_KeepSelection Then MyBase.SetSelectedRowCore(rowIndex, selected)
+        End Sub
+
+        ''' <summary>A right click is no content click (Mono's would tick a check box), as on .NET.</summary>
+        Protected Overrides Sub OnMouseClick(e As MouseEventArgs)
+            m_RightClick = e.Button = MouseButtons.Right
+            MyBase.OnMouseClick(e)
+            m_RightClick = False
+        End Sub
+
+        Protected Overrides Sub OnCellContentClick(e As DataGridViewCellEventArgs)
+            If Not m_RightClick Then MyBase.OnCellContentClick(e)
+        End Sub
+
+        ''' <summary>A right click in a cell shows the cell's context menu, else its column's, its row's or the grid's, as .NET's
+        ''' grid does (Mono's shows only the grid's).</summary>
+        Protected Overrides Sub WndProc(ByRef m As Message)
+            If m.Msg = &H7B Then ' WM_CONTEXTMENU, at a point on the screen
+                Dim p As Point = PointToClient(New Point(m.LParam.ToInt32() And &HFFFF, m.LParam.ToInt32() >> 16))
+                Dim hit As HitTestInfo = HitTest(p.X, p.Y)
+                If hit.Type = DataGridViewHitTestType.Cell Then
+                    Dim c As DataGridViewCell = Rows(hit.RowIndex).Cells(hit.ColumnIndex)
+                    Dim menu As ContextMenuStrip = If(c.ContextMenuStrip, If(c.OwningColumn.ContextMenuStrip, If(c.OwningRow.ContextMenuStrip, ContextMenuStrip)))
+                    If menu IsNot Nothing Then
+                        menu.Show(Me, p)
+                        Return
+                    End If
+                End If
+            End If
+            MyBase.WndProc(m)
+        End Sub
     End Class
 
     Public Class ISH_ListView

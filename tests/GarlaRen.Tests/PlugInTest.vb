@@ -79,6 +79,17 @@ Public MustInherit Class PlugInTest
         Throw New ArgumentException("no method " & method & " in " & owner.GetType().Name)
     End Function
 
+    ''' <summary>A right click in the middle of the cell, as Mono's message loop hands it to the grid (button down, button up):
+    ''' the grid's own mouse handling raises MouseDown, MouseClick, the context menu and MouseUp.</summary>
+    Protected Shared Sub RightClickCell(c As DataGridViewCell)
+        Dim grid As DataGridView = c.DataGridView
+        Dim r As Rectangle = grid.GetCellDisplayRectangle(c.ColumnIndex, c.RowIndex, False)
+        Dim at As New IntPtr((r.Y + r.Height \ 2) << 16 Or (r.X + r.Width \ 2))
+        Raise(grid, "WndProc", Message.Create(grid.Handle, &H204, New IntPtr(2), at)) ' WM_RBUTTONDOWN, MK_RBUTTON
+        Raise(grid, "WndProc", Message.Create(grid.Handle, &H205, IntPtr.Zero, at)) ' WM_RBUTTONUP
+        Application.DoEvents()
+    End Sub
+
     ''' <summary>The next message boxes are answered with these results, in order, as a user would.</summary>
     Protected Sub AnswerBoxes(ParamArray results As DialogResult())
         For Each r As DialogResult In results

@@ -31,13 +31,9 @@ Public Class SpaceMenuTests
         Spaces.EndEdit()
     End Sub
 
-    ''' <summary>A right click on the cell (client coordinates; the plug-in's MouseDown takes left clicks only, and Mono's
-    ''' would select the cell where Windows keeps the selection); returns the menu item of that name.</summary>
+    ''' <summary>A right click on the cell; returns the menu item of that name.</summary>
     Private Function RightClick(c As DataGridViewCell, item As String) As Object
-        Dim rect As Rectangle = Spaces.GetCellDisplayRectangle(c.ColumnIndex, c.RowIndex, False)
-        Dim args As New MouseEventArgs(MouseButtons.Right, 1, rect.X + rect.Width \ 2, rect.Y + rect.Height \ 2, 0)
-        Raise(Spaces, "OnMouseClick", args)
-        Application.DoEvents()
+        RightClickCell(c)
         Return Ctl(Of Object)(item)
     End Function
 
@@ -224,8 +220,8 @@ Public Class SpaceMenuTests
     Public Sub UserModeSetsTextOfSelectedCellsFromValuesInUse()
         Query("UPDATE T_FM_PARKPLATZ SET BEMERKUNG = 'Dienstwagen' WHERE PNR = '1001'")
         Open(True)
-        Spaces.ClearSelection()
-        Cell("IDENT", "Berger, Eva", "colPP_UAbt").Selected = True
+        ' Two cells selected; the right click is on the current one.
+        Spaces.CurrentCell = Cell("IDENT", "Berger, Eva", "colPP_UAbt")
         Cell("IDENT", "Schmid, Lisa", "colPP_UAbt").Selected = True
         Dim uabt As ToolStripMenuItem = CType(RightClick(Cell("IDENT", "Berger, Eva", "colPP_UAbt"), "mnuTextUAbt"), ToolStripMenuItem)
         Assert.That(uabt.DropDownItems.Cast(Of ToolStripItem).Select(Function(i) i.Text), [Is].EqualTo({"(leer)", "", "Buchhaltung", "Personal"}))

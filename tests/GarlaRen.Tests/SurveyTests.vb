@@ -109,8 +109,16 @@ Public Class SurveyTests
 
         B(Of CheckBox)("chkFilter").Checked = False
         Assert.That(Ids(lig, "LIEGID"), [Is].EqualTo("000000,100001,100002"))
+        ' The column's menu, opened by a right click on a property's box (which stays as it is).
+        Dim menu As ContextMenuStrip = B(Of ContextMenuStrip)("cmnuDGLieg")
+        RightClickCell(lig.Rows(1).Cells("colRepLiegObj"))
+        Assert.That(menu.Visible, [Is].True)
+        Assert.That(Ids(lig, "RepLiegObj"), [Is].EqualTo(",,"))
         B(Of ToolStripMenuItem)("mnuSelectAll").PerformClick()
+        menu.Close()
         Assert.That(Ids(lig, "RepLiegObj"), [Is].EqualTo("True,True,True"))
+        RightClickCell(lig.Rows(2).Cells("colRepLiegObj"))
+        Assert.That(menu.Visible, [Is].True)
         B(Of ToolStripMenuItem)("mnuDeselectAll").PerformClick()
         Assert.That(Ids(lig, "RepLiegObj"), [Is].EqualTo("False,False,False"))
     End Sub
