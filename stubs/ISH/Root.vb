@@ -107,6 +107,99 @@ Namespace ISH
             Return New DragEventArgs(e.Data, state, e.X, e.Y, e.AllowedEffect, e.Effect)
         End Function
 
+        ''' <summary>Check box and combo box columns get the cells below, which format and parse as .NET's do.</summary>
+        Protected Overrides Sub OnColumnAdded(e As DataGridViewColumnEventArgs)
+            If e.Column.CellTemplate IsNot Nothing Then
+                If e.Column.CellTemplate.GetType() Is GetType(DataGridViewCheckBoxCell) Then e.Column.CellTemplate = New TwoStateCheckBoxCell()
+                If e.Column.CellTemplate.GetType() Is GetType(DataGridViewComboBoxCell) Then e.Column.CellTemplate = New ListComboBoxCell()
+            End If
+            MyBase.OnColumnAdded(e)
+        End Sub
+
+        ''' <summary>A two-state check box formats DBNull as False, as on .NET (Mono gives DBNull).</summary>
+        Private Class TwoStateCheckBoxCell
+            Inherits DataGridViewCheckBoxCell
+
+            Protected Overrides Function GetFormattedValue(value As Object, rowIndex As Integer, ByRef cellStyle As DataGridViewCellStyle,
+                    valueTypeConverter As ComponentModel.TypeConverter, formattedValueTypeConverter As ComponentModel.TypeConverter,
+                    context As DataGridViewDataErrorContexts) As Object
+                If IsDBNull(value) AndAlso Not ThreeState Then Return False
+                Return MyBase.GetFormattedValue(value, rowIndex, cellStyle, valueTypeConverter, formattedValueTypeConverter, context)
+            End Function
+        End Class
+
+        ''' <summary>A combo box cell as on .NET: it shows the DisplayMember text of its value, stores a picked text as its
+        ''' ValueMember value, opens on its own item and lists the column's DataSource of the moment (Mono shows and parses the
+        ''' value itself, opens on the first item and keeps the DataSource each cell was made with).</summary>
+        Private Class ListComboBoxCell
+            Inherits DataGridViewComboBoxCell
+
+            Protected Overrides Function GetFormattedValue(value As Object, rowIndex As Integer, ByRef cellStyle As DataGridViewCellStyle,
+                    valueTypeConverter As ComponentModel.TypeConverter, formattedValueTypeConverter As ComponentModel.TypeConverter,
+                    context As DataGridViewDataErrorContexts) As Object
+                TakeColumnList()
+                Return MyBase.GetFormattedValue(If(Find(value, ValueMember, DisplayMember), value), rowIndex, cellStyle, valueTypeConverter, formattedValueTypeConverter, context)
+            End Function
+
+            Public Overrides Function ParseFormattedValue(formattedValue As Object, cellStyle As DataGridViewCellStyle,
+                    formattedValueTypeConverter As ComponentModel.TypeConverter, valueTypeConverter As ComponentModel.TypeConverter) As Object
+                TakeColumnList()
+                Return If(Find(formattedValue, DisplayMember, ValueMember), MyBase.ParseFormattedValue(formattedValue, cellStyle, formattedValueTypeConverter, valueTypeConverter))
+            End Function
+
+            Public Overrides Sub InitializeEditingControl(rowIndex As Integer, initialFormattedValue As Object, dataGridViewCellStyle As DataGridViewCellStyle)
+                TakeColumnList()
+                MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
+                Dim box As ComboBox = CType(DataGridView.EditingControl, ComboBox)
+                box.SelectedIndex = box.FindStringExact(CStr(initialFormattedValue))
+            End Sub
+
+            ''' <summary>The column's list, as .NET gives it to each of the column's cells.</summary>
+            Private Sub TakeColumnList()
+                Dim column As DataGridViewComboBoxColumn = TryCast(OwningColumn, DataGridViewComboBoxColumn)
+                If column Is Nothing Then Return
+                DataSource = column.DataSource
+                DisplayMember = column.DisplayMember
+                ValueMember = column.ValueMember
+            End Sub
+
+            ''' <summary>The toMember value of the first list item whose fromMember value reads as key (Nothing: none).</summary>
+            Private Function Find(key As Object, fromMember As String, toMember As String) As Object
+                If key Is Nothing OrElse DataSource Is Nothing Then Return Nothing
+                For Each item As Object In CType(ListBindingHelper.GetList(DataSource), IEnumerable)
+                    Dim props As ComponentModel.PropertyDescriptorCollection = ComponentModel.TypeDescriptor.GetProperties(item)
+                    If props.Find(fromMember, True).GetValue(item).ToString() = key.ToString() Then Return props.Find(toMember, True).GetValue(item)
+                Next
+                Return Nothing
+            End Function
+        End Class
+
+        Private m_Validated As DataGridViewCellEventArgs
+
+        ''' <summary>An edit's CellValidated comes once its value is stored, as on .NET (Mono raises it before storing the
+        ''' value; its EndEdit then stores it and raises CellEndEdit).</summary>
+        Protected Overrides Sub OnCellValidated(e As DataGridViewCellEventArgs)
+            If IsCurrentCellInEditMode Then m_Validated = e Else MyBase.OnCellValidated(e)
+        End Sub
+
+        Protected Overrides Sub OnCellEndEdit(e As DataGridViewCellEventArgs)
+            If m_Validated IsNot Nothing Then MyBase.OnCellValidated(m_Validated)
+            m_Validated = Nothing
+            MyBase.OnCellEndEdit(e)
+        End Sub
+
+        ''' <summary>A column whose DataPropertyName the bound list gains after binding shows its values at once, as on .NET
+        ''' (Mono maps columns to the list's properties only when binding, and asks the grid for the other columns' values).</summary>
+        Protected Overrides Sub OnCellValueNeeded(e As DataGridViewCellValueEventArgs)
+            Dim item As Object = Rows(e.RowIndex).DataBoundItem
+            Dim name As String = Columns(e.ColumnIndex).DataPropertyName
+            If item IsNot Nothing AndAlso name <> "" Then
+                Dim prop As ComponentModel.PropertyDescriptor = ComponentModel.TypeDescriptor.GetProperties(item).Find(name, True)
+                If prop IsNot Nothing Then e.Value = prop.GetValue(item)
+            End If
+            MyBase.OnCellValueNeeded(e)
+        End Sub
+
         ''' <summary>Removing a bound row deletes its DataRow, as the host's grid does on .NET (Mono drops only the grid row;
         ''' Mono's own list-change and Delete-key paths do not come through Remove).</summary>
         Protected Overrides Function CreateRowsInstance() As DataGridViewRowCollection

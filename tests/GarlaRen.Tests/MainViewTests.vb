@@ -158,6 +158,8 @@ Public Class MainViewTests
 
     <Test>
     Public Sub SwitchesModesWithOptionalFields()
+        ' Berger holds a permanent space with a Dienststelle outside the department's filter.
+        Query("UPDATE T_FMS_PERSON SET PERSTYPE = 10 WHERE PNR = '1003'; UPDATE T_FM_PARKPLATZ SET DSTNRK = 'B9' WHERE PNR = '1003'")
         Start()
         ChooseDepartment(1)
         Dim grid As DataGridView = Ctl(Of DataGridView)("dgParkplatz")
@@ -170,6 +172,7 @@ Public Class MainViewTests
         Assert.That(Idents(grid), [Is].EquivalentTo({"Maier, Anna", "Huber, Karl", "*** FREI ***", "Berger, Eva", "Schmid, Lisa"}))
         Assert.That(grid.Columns.Contains("DSH0"), [Is].False)
         Assert.That(grid.Columns("colPP_RKVID").Visible OrElse grid.Columns("colPP_Pnum").Visible, [Is].False)
+        Assert.That(grid.Rows(IndexOf(grid, "IDENT", "Berger, Eva")).Cells("colPP_DSTNRK").Value, [Is].EqualTo("B9 / A1"))
         Assert.That(Ctl(Of CheckBox)("chkOnlyZugew").Checked, [Is].False)
         Assert.That(Idents(Ctl(Of DataGridView)("dgParkUser")), Has.Member("Gruber, Franz"))
         Ctl(Of ToolStripButton)("tsbParkAttach").PerformClick()

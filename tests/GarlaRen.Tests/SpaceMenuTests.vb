@@ -84,13 +84,25 @@ Public Class SpaceMenuTests
     <Test>
     Public Sub TypeChangeIsWrittenAtOnce()
         Open()
-        ' Mono's combo cell cannot parse the chosen name back to its id, so the value is set as Windows parses it,
-        ' and the grid's CellValidated on leaving the cell is raised.
+        ' A type added in the parking types dialog, then picked by name in the type cell's drop-down of space 1.
+        WhenShown(Of GarlaRen.ParkAddTyp)(Sub(f)
+                                               Field(Of ComboBox)(f, "cmbPTyp").Text = "Tiefgarage"
+                                               Dim add As Button = Field(Of Button)(f, "cmdAdd")
+                                               f.BeginInvoke(New Action(AddressOf add.PerformClick))
+                                           End Sub)
+        AnswerBoxes(DialogResult.OK)
+        WhenShown(Of GarlaRen.ParkAddTyp)(Sub(f) Field(Of Button)(f, "cmdClose").PerformClick())
+        Ctl(Of Button)("cmdPTypeAdd").PerformClick()
         Dim typ As DataGridViewCell = Cell("PNUM", 1, "colPP_Parktyp")
+        Assert.That(typ.FormattedValue, [Is].EqualTo("PKW"))
         Spaces.CurrentCell = typ
-        typ.Value = 2
-        Raise(Spaces, "OnCellValidated", New DataGridViewCellEventArgs(typ.ColumnIndex, typ.RowIndex))
-        Assert.That(Query("SELECT TYP FROM T_FM_PARKPLATZ_STAMM WHERE VERSION_ID = 1 AND PNUM = 1").Rows(0)(0), [Is].EqualTo(2))
+        Spaces.BeginEdit(False)
+        Dim box As ComboBox = CType(Spaces.EditingControl, ComboBox)
+        Assert.That(box.Text, [Is].EqualTo("PKW"))
+        box.SelectedIndex = box.FindStringExact("Tiefgarage") ' picked in the drop-down
+        Spaces.CurrentCell = Cell("PNUM", 1, "colPP_ParkBez") ' the cell left
+        Assert.That(Query("SELECT t.BEZ FROM T_FM_PARKPLATZ_STAMM s JOIN T_FM_PARKPLATZTYP t ON t.ID = s.TYP WHERE VERSION_ID = 1 AND PNUM = 1").Rows(0)(0), [Is].EqualTo("Tiefgarage"))
+        Assert.That(typ.FormattedValue, [Is].EqualTo("Tiefgarage"))
         Assert.That(Ctl(Of Button)("cmdSaveParkGridChanges").Enabled, [Is].False)
     End Sub
 

@@ -48,6 +48,18 @@ Public Class SurveyTests
         Application.DoEvents()
     End Sub
 
+    ''' <summary>A left click on a property's report check box, as the window system sends it to the grid (button down, up).</summary>
+    Private Sub TickProperty(liegId As String)
+        Dim lig As DataGridView = B(Of DataGridView)("dgLIG")
+        Dim cell As DataGridViewCell = lig.Rows(IndexOf(lig, "LIEGID", liegId)).Cells("colRepLiegObj")
+        Dim box As Rectangle = cell.ContentBounds
+        box.Offset(lig.GetCellDisplayRectangle(cell.ColumnIndex, cell.RowIndex, False).Location)
+        Dim xy As New IntPtr((box.Y + box.Height \ 2) << 16 Or (box.X + box.Width \ 2))
+        Raise(lig, "WndProc", Message.Create(lig.Handle, &H201, New IntPtr(1), xy))
+        Raise(lig, "WndProc", Message.Create(lig.Handle, &H202, IntPtr.Zero, xy))
+        Application.DoEvents()
+    End Sub
+
     ''' <summary>Right click on the survey grid, then the context menu item.</summary>
     Private Sub SurveyMenu(row As Integer, item As String)
         ClickSurveys(MouseButtons.Right, row)
@@ -237,18 +249,14 @@ Public Class SurveyTests
         Pump()
         Assert.That(Boxes.Single(), Does.Contain("Bitte wählen sie zuerst"))
 
-        Dim lig As DataGridView = B(Of DataGridView)("dgLIG")
-        Dim tick As New DataGridViewCellEventArgs(lig.Columns("colRepLiegObj").Index, IndexOf(lig, "LIEGID", "100001"))
-        ' Deselect all first: on Mono an unset tick's FormattedValue is DBNull (False on .NET), which the click handler cannot read.
-        B(Of ToolStripMenuItem)("mnuDeselectAll").PerformClick()
-        Raise(lig, "OnCellContentClick", tick)
+        TickProperty("100001")
         B(Of Button)("cmdReports").PerformClick()
         Pump()
         Dim rep As FReports = Application.OpenForms.OfType(Of FReports)().Single()
         Assert.That(Query("SELECT count(*) FROM T_FM_PARKPLATZERHEBUNG WHERE ID IN " & rep.SQLParameters("@ids")).Rows(0)(0), [Is].EqualTo(2))
         rep.Close()
 
-        Raise(lig, "OnCellContentClick", tick)
+        TickProperty("100001")
         SelectProperty("100001")
         B(Of DataGridView)("dgOBJ").Rows(1).Cells("colCkBoegen").Value = True
         B(Of Button)("cmdReports").PerformClick()
