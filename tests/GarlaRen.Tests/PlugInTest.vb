@@ -79,14 +79,15 @@ Public MustInherit Class PlugInTest
         Throw New ArgumentException("no method " & method & " in " & owner.GetType().Name)
     End Function
 
-    ''' <summary>A right click in the middle of the cell, as Mono's message loop hands it to the grid (button down, button up):
-    ''' the grid's own mouse handling raises MouseDown, MouseClick, the context menu and MouseUp.</summary>
-    Protected Shared Sub RightClickCell(c As DataGridViewCell)
+    ''' <summary>A click in the middle of the cell, as Mono's message loop hands it to the grid (button down, button up):
+    ''' the grid's own mouse handling raises MouseDown, MouseClick, CellContentClick, the context menu and MouseUp.</summary>
+    Protected Shared Sub ClickCell(c As DataGridViewCell, Optional button As MouseButtons = MouseButtons.Left)
         Dim grid As DataGridView = c.DataGridView
         Dim r As Rectangle = grid.GetCellDisplayRectangle(c.ColumnIndex, c.RowIndex, False)
         Dim at As New IntPtr((r.Y + r.Height \ 2) << 16 Or (r.X + r.Width \ 2))
-        Raise(grid, "WndProc", Message.Create(grid.Handle, &H204, New IntPtr(2), at)) ' WM_RBUTTONDOWN, MK_RBUTTON
-        Raise(grid, "WndProc", Message.Create(grid.Handle, &H205, IntPtr.Zero, at)) ' WM_RBUTTONUP
+        Dim right As Boolean = button = MouseButtons.Right
+        Raise(grid, "WndProc", Message.Create(grid.Handle, If(right, &H204, &H201), New IntPtr(If(right, 2, 1)), at)) ' WM_xBUTTONDOWN
+        Raise(grid, "WndProc", Message.Create(grid.Handle, If(right, &H205, &H202), IntPtr.Zero, at)) ' WM_xBUTTONUP
         Application.DoEvents()
     End Sub
 

@@ -33,7 +33,7 @@ Public Class SpaceMenuTests
 
     ''' <summary>A right click on the cell; returns the menu item of that name.</summary>
     Private Function RightClick(c As DataGridViewCell, item As String) As Object
-        RightClickCell(c)
+        ClickCell(c, MouseButtons.Right)
         Return Ctl(Of Object)(item)
     End Function
 

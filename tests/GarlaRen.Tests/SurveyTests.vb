@@ -48,18 +48,6 @@ Public Class SurveyTests
         Application.DoEvents()
     End Sub
 
-    ''' <summary>A left click on a property's report check box, as the window system sends it to the grid (button down, up).</summary>
-    Private Sub TickProperty(liegId As String)
-        Dim lig As DataGridView = B(Of DataGridView)("dgLIG")
-        Dim cell As DataGridViewCell = lig.Rows(IndexOf(lig, "LIEGID", liegId)).Cells("colRepLiegObj")
-        Dim box As Rectangle = cell.ContentBounds
-        box.Offset(lig.GetCellDisplayRectangle(cell.ColumnIndex, cell.RowIndex, False).Location)
-        Dim xy As New IntPtr((box.Y + box.Height \ 2) << 16 Or (box.X + box.Width \ 2))
-        Raise(lig, "WndProc", Message.Create(lig.Handle, &H201, New IntPtr(1), xy))
-        Raise(lig, "WndProc", Message.Create(lig.Handle, &H202, IntPtr.Zero, xy))
-        Application.DoEvents()
-    End Sub
-
     ''' <summary>Right click on the survey grid, then the context menu item.</summary>
     Private Sub SurveyMenu(row As Integer, item As String)
         ClickSurveys(MouseButtons.Right, row)
@@ -123,13 +111,13 @@ Public Class SurveyTests
         Assert.That(Ids(lig, "LIEGID"), [Is].EqualTo("000000,100001,100002"))
         ' The column's menu, opened by a right click on a property's box (which stays as it is).
         Dim menu As ContextMenuStrip = B(Of ContextMenuStrip)("cmnuDGLieg")
-        RightClickCell(lig.Rows(1).Cells("colRepLiegObj"))
+        ClickCell(lig.Rows(1).Cells("colRepLiegObj"), MouseButtons.Right)
         Assert.That(menu.Visible, [Is].True)
         Assert.That(Ids(lig, "RepLiegObj"), [Is].EqualTo(",,"))
         B(Of ToolStripMenuItem)("mnuSelectAll").PerformClick()
         menu.Close()
         Assert.That(Ids(lig, "RepLiegObj"), [Is].EqualTo("True,True,True"))
-        RightClickCell(lig.Rows(2).Cells("colRepLiegObj"))
+        ClickCell(lig.Rows(2).Cells("colRepLiegObj"), MouseButtons.Right)
         Assert.That(menu.Visible, [Is].True)
         B(Of ToolStripMenuItem)("mnuDeselectAll").PerformClick()
         Assert.That(Ids(lig, "RepLiegObj"), [Is].EqualTo("False,False,False"))
@@ -257,14 +245,16 @@ Public Class SurveyTests
         Pump()
         Assert.That(Boxes.Single(), Does.Contain("Bitte wählen sie zuerst"))
 
-        TickProperty("100001")
+        Dim lig As DataGridView = B(Of DataGridView)("dgLIG")
+        Dim box As DataGridViewCell = lig.Rows(IndexOf(lig, "LIEGID", "100001")).Cells("colRepLiegObj")
+        ClickCell(box)
         B(Of Button)("cmdReports").PerformClick()
         Pump()
         Dim rep As FReports = Application.OpenForms.OfType(Of FReports)().Single()
         Assert.That(Query("SELECT count(*) FROM T_FM_PARKPLATZERHEBUNG WHERE ID IN " & rep.SQLParameters("@ids")).Rows(0)(0), [Is].EqualTo(2))
         rep.Close()
 
-        TickProperty("100001")
+        ClickCell(box)
         SelectProperty("100001")
         B(Of DataGridView)("dgOBJ").Rows(1).Cells("colCkBoegen").Value = True
         B(Of Button)("cmdReports").PerformClick()
