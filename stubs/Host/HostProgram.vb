@@ -267,8 +267,9 @@ Namespace HostStandIn
 
         ''' <summary>A double click on a result row goes to its element (selects it in the drawing).</summary>
         Private Sub SearchResult_DoubleClick(sender As Object, e As DataGridViewCellEventArgs)
-            If LastSearchResult Is Nothing OrElse e.RowIndex < 0 OrElse e.RowIndex >= LastSearchResult.Entries.Count Then Return
-            Dim routes As RKVElement() = LastSearchResult.Entries(e.RowIndex).Routes
+            If LastSearchResult Is Nothing OrElse e.RowIndex < 0 Then Return
+            Dim row As DataRow = CType(MainForm.dgSearchResult.Rows(e.RowIndex).DataBoundItem, DataRowView).Row
+            Dim routes As RKVElement() = LastSearchResult.Entries(row.Table.Rows.IndexOf(row)).Routes
             If routes IsNot Nothing AndAlso routes.Length > 0 Then SelectElements(routes(0).RKVId)
         End Sub
 

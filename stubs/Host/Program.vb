@@ -6,6 +6,8 @@ Namespace HostStandIn
         <STAThread>
         Public Shared Sub Main(args As String())
             Application.EnableVisualStyles()
+            ' An error in an event handler is shown and the program goes on, as the host does on .NET.
+            AddHandler Application.ThreadException, Sub(s, e) ISH.LogHandler.ShowError(GetType(Program), "Unerwarteter Fehler.", e.Exception)
             Dim drawing As ISH.XMLStructure.XMLDocument.XMLDoc = Nothing
             If args.Length > 1 Then drawing = ISH.XMLStructure.XMLDocument.XMLDoc.Load(args(1))
             Dim host As New HostProgram(If(args.Length > 0, args(0), Nothing), drawing)

@@ -1,6 +1,6 @@
 ' Stand-in for the host: the person dialogs of the host's personnel module - the person selector
 ' (ISH.BLL.Persons) and the "find a person" form (ISH.BLL.Forms). Both read T_FMS_PERSON (or the
-' table named) through the data source.
+' table named) through the data source; the selector also adds and renames external persons.
 Imports System.Data.Common
 Imports ISH.XMLStructure
 
@@ -23,6 +23,8 @@ Namespace ISH.BLL.Persons
 
         ''' <summary>Name searches list only external users (T_FMS_PERSON.EXTERN).</summary>
         Public Property ExternOnly As Boolean
+        ''' <summary>The listed names (FNAM, VNAM) can be changed in the grid.</summary>
+        Public Property EditNames As Boolean
 
         Public Sub New(ds As ISHDataSource, tableName As String, maxCount As Integer, withButtons As Boolean)
             If Not System.Text.RegularExpressions.Regex.IsMatch(tableName, "^\w+$") Then Throw New ArgumentException("Ungültiger Tabellenname: " & tableName)
@@ -73,6 +75,12 @@ Namespace ISH.BLL.Persons
 
         Private Sub ShowRows(dt As DataTable)
             dgPersons.DataSource = dt
+            If EditNames Then
+                dgPersons.ReadOnly = False
+                For Each c As DataGridViewColumn In dgPersons.Columns
+                    c.ReadOnly = c.Name.ToUpper() <> "FNAM" AndAlso c.Name.ToUpper() <> "VNAM"
+                Next
+            End If
             dgPersons.ClearSelection()
             If dt.Rows.Count > 0 Then dgPersons.Rows(0).Selected = True
         End Sub
@@ -111,6 +119,7 @@ Namespace ISH.BLL.Persons
         Private ReadOnly m_MaxCount As Integer
         Private ReadOnly m_InitialPnrs As String()
         Private ReadOnly m_ExternOnly As Boolean
+        Private ReadOnly m_EditExternals As Boolean
 
         ''' <summary>The picked persons' numbers, ";"-joined.</summary>
         Public ReadOnly Property PNRs As String = ""
@@ -130,18 +139,38 @@ Namespace ISH.BLL.Persons
             Me.New(pnrs, maxCount, ds, "T_FMS_PERSON")
             Me.InitialState = initialState
             m_ExternOnly = content = FormContent.RestrictToExternal
+            m_EditExternals = actions = ExternalActions.Edit
         End Sub
 
         ''' <summary>Shows the list (the persons handed in when editing users or when numbers were given,
-        ''' else empty until a name is searched); OK takes the selected persons.</summary>
+        ''' else empty until a name is searched); OK takes the selected persons. With ExternalActions.Edit
+        ''' adding asks for the name of a new external person and creates it, editing saves the changed names.</summary>
         Public Function ShowSelector(owner As IWin32Window) As DialogResult
-            Using f As New PersonSearchForm(m_ds, m_Table, m_MaxCount, True) With {.ExternOnly = m_ExternOnly}
+            If m_EditExternals AndAlso InitialState = FormInitialState.Add_User Then
+                Using f As New ExternalPersonForm()
+                    If f.ShowDialog(owner) <> DialogResult.OK OrElse f.txtFNAM.Text.Trim() = "" Then Return DialogResult.Cancel
+                    Dim fnam As String = f.txtFNAM.Text.Trim(), vnam As String = f.txtVNAM.Text.Trim()
+                    _PNRs = CStr(m_ds.RunQuery("INSERT INTO " & m_Table & " (PNR, DVERNR, FNAM, VNAM, IDENT, EXTERN) SELECT CAST(COALESCE(MAX(CAST(PNR AS integer)), 0) + 1 AS varchar), " &
+                        "'00', @f, @v, @i, true FROM " & m_Table & " RETURNING PNR", New DbParameter() {m_ds.GetNewParameter("@f", fnam),
+                        m_ds.GetNewParameter("@v", vnam), m_ds.GetNewParameter("@i", fnam & ", " & vnam)}).Rows(0)(0))
+                    _Names = vnam & " " & fnam
+                    Return DialogResult.OK
+                End Using
+            End If
+            Using f As New PersonSearchForm(m_ds, m_Table, m_MaxCount, True) With {.ExternOnly = m_ExternOnly, .EditNames = m_EditExternals}
                 f.Text = If(InitialState = FormInitialState.Edit_User AndAlso m_InitialPnrs.Length > 0, "Externe Nutzer", "Person auswählen")
                 If m_InitialPnrs.Length > 0 Then f.ShowPnrs(m_InitialPnrs)
                 Dim result As DialogResult = f.ShowDialog(owner)
                 If result = DialogResult.OK Then
                     Dim rows As List(Of DataRow) = f.SelectedPersons()
                     If rows.Count = 0 Then Return DialogResult.Cancel
+                    Dim dt As DataTable = CType(f.dgPersons.DataSource, DataTable)
+                    f.BindingContext(dt).EndCurrentEdit()
+                    For Each r As DataRow In dt.Rows
+                        If r.RowState = DataRowState.Modified Then m_ds.RunQuery("UPDATE " & m_Table & " SET FNAM = @f, VNAM = @v, IDENT = @i WHERE PNR = @p AND DVERNR = @d",
+                            New DbParameter() {m_ds.GetNewParameter("@f", r("FNAM")), m_ds.GetNewParameter("@v", r("VNAM")), m_ds.GetNewParameter("@i", r("FNAM") & ", " & r("VNAM")),
+                            m_ds.GetNewParameter("@p", r("PNR")), m_ds.GetNewParameter("@d", r("DVERNR"))})
+                    Next
                     If m_MaxCount > 0 AndAlso rows.Count > m_MaxCount Then rows = rows.GetRange(0, m_MaxCount)
                     Dim p As New List(Of String), n As New List(Of String)
                     For Each r As DataRow In rows
@@ -154,6 +183,28 @@ Namespace ISH.BLL.Persons
                 Return result
             End Using
         End Function
+
+    End Class
+
+    ''' <summary>The name of a new external person: last name (txtFNAM), first name (txtVNAM), OK / Cancel (cmdOK, cmdCancel).</summary>
+    Public Class ExternalPersonForm
+        Inherits Form
+
+        Public ReadOnly txtFNAM As New TextBox() With {.Name = "txtFNAM", .Width = 250}
+        Public ReadOnly txtVNAM As New TextBox() With {.Name = "txtVNAM", .Width = 250}
+        Public ReadOnly cmdOK As New Button() With {.Name = "cmdOK", .Text = "OK", .DialogResult = DialogResult.OK}
+        Public ReadOnly cmdCancel As New Button() With {.Name = "cmdCancel", .Text = "Abbrechen", .DialogResult = DialogResult.Cancel}
+
+        Public Sub New()
+            Text = "Externen Nutzer anlegen"
+            Size = New Size(380, 150)
+            StartPosition = FormStartPosition.CenterParent
+            Dim p As New FlowLayoutPanel() With {.Dock = DockStyle.Fill}
+            p.Controls.AddRange(New Control() {New Label() With {.Text = "Nachname:", .Width = 80}, txtFNAM, New Label() With {.Text = "Vorname:", .Width = 80}, txtVNAM, cmdOK, cmdCancel})
+            Controls.Add(p)
+            AcceptButton = cmdOK
+            CancelButton = cmdCancel
+        End Sub
 
     End Class
 

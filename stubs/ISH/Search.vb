@@ -45,8 +45,8 @@ Namespace ISH.Search
             Return Nothing
         End Function
 
-        ''' <summary>Conditions for the parameters that have a value: "CAST(col AS varchar(255)) LIKE @name" joined
-        ''' with AND (OR when combineWithOr), col = the parameter's column or else its name. In a value * and ?
+        ''' <summary>Conditions for the parameters that have a value: "CAST(col AS varchar(255)) ILIKE @name" (any case, as on
+        ''' SQL Server) joined with AND (OR when combineWithOr), col = the parameter's column or else its name. In a value * and ?
         ''' are wildcards; "$PNR$" in a user parameter stands for the signed-in user's id.</summary>
         Protected Function GetSQLWhere(parameters As List(Of ISearchParameter), combineWithOr As Boolean,
                                        createParameter As Func(Of String, Object, DbParameter)) As Tuple(Of String, List(Of DbParameter))
@@ -60,7 +60,7 @@ Namespace ISH.Search
                         value = ISH.BLL.LROOE.LROOESecurityProvider.CurrentUser.ID.ToString()
                     End If
                     Dim paramName As String = "@p_" & p.Name
-                    conditions.Add("CAST(" & If(String.IsNullOrEmpty(p.Column), p.Name, p.Column) & " AS varchar(255)) LIKE " & paramName)
+                    conditions.Add("CAST(" & If(String.IsNullOrEmpty(p.Column), p.Name, p.Column) & " AS varchar(255)) ILIKE " & paramName)
                     dbParams.Add(createParameter(paramName, value.Replace("*", "%").Replace("?", "_")))
                 Next
             End If

@@ -25,11 +25,9 @@ Public Class HostDialogTests
         Raise(grid, "OnMouseDown", New MouseEventArgs(button, 1, rect.X + rect.Width \ 2, rect.Y + rect.Height \ 2, 0))
     End Sub
 
-    ''' <summary>When the person selector is shown: its title and the persons listed (after a search for all
-    ''' names when it starts empty), then OK.</summary>
+    ''' <summary>When the person selector is shown: its title and the persons listed, then OK.</summary>
     Private Sub WhenSelectorShown(result As List(Of String))
         WhenShown(Of PersonSearchForm)(Sub(p)
-                                           If p.dgPersons.Rows.Count = 0 Then p.cmdSearch.PerformClick()
                                            result.Add(p.Text & ": " & String.Join(",", From r As DataGridViewRow In p.dgPersons.Rows Select CStr(r.Cells("IDENT").Value)))
                                            p.cmdOK.PerformClick()
                                        End Sub)
@@ -52,10 +50,14 @@ Public Class HostDialogTests
         Application.DoEvents()
         Assert.That(find.Enabled, [Is].True)
 
-        Dim shown As New List(Of String)
-        WhenSelectorShown(shown)
+        Ctl(Of ToolStripButton)("tsbNutzerEdit").PerformClick()
+        WhenShown(Of ExternalPersonForm)(Sub(p)
+                                             p.txtFNAM.Text = "Neu"
+                                             p.txtVNAM.Text = "Nina"
+                                             p.cmdOK.PerformClick()
+                                         End Sub)
         PressOnPersonRow(1, MouseButtons.Left)
-        Assert.That(shown, [Is].EqualTo({"Person auswählen: Extern, Fritz"}))
+        Assert.That(IndexOf(Ctl(Of DataGridView)("dgParkUser"), "IDENT", "Neu, Nina"), [Is].GreaterThan(1))
     End Sub
 
     <Test>

@@ -48,7 +48,7 @@ Public Class HostTests
         Assert.That(byId.Entries.Select(Function(e) e.GetValue("FNAM")), [Is].EquivalentTo({"Maier", "Huber"}))
         Assert.That(byId.Entries(0).Routes(0).RKVId, [Is].EqualTo(Elem1))
         Assert.That(Host.RunSearch("100001-*").Entries.Count, [Is].EqualTo(2))
-        Dim byName As ISearchResultList = Search("FNAM", "Maier")
+        Dim byName As ISearchResultList = Search("FNAM", "maier")
         Assert.That(byName.Entries.Count, [Is].EqualTo(1))
         Assert.That(byName.Entries(0).GetValue("KLAPPE") & "|" & byName.Entries(0).GetValue("KENNZ") & "|" & byName.Entries(0).GetValue("BESCHRIFTUNG"),
                     [Is].EqualTo("1201|L 123 AB|P1"))
