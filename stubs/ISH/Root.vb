@@ -78,25 +78,19 @@ Namespace ISH
         ''' <summary>The drag events get the KeyState that .NET gives (modifier keys and mouse buttons held; Mono's drags
         ''' give 0), and the Effect their handlers set goes back to the drag.</summary>
         Protected Overrides Sub OnDragEnter(e As DragEventArgs)
-            Dim args As DragEventArgs = WithKeyState(e)
-            MyBase.OnDragEnter(args)
-            e.Effect = args.Effect
+            WithKeyState(e, AddressOf MyBase.OnDragEnter)
         End Sub
 
         Protected Overrides Sub OnDragOver(e As DragEventArgs)
-            Dim args As DragEventArgs = WithKeyState(e)
-            MyBase.OnDragOver(args)
-            e.Effect = args.Effect
+            WithKeyState(e, AddressOf MyBase.OnDragOver)
         End Sub
 
         Protected Overrides Sub OnDragDrop(e As DragEventArgs)
-            Dim args As DragEventArgs = WithKeyState(e)
-            MyBase.OnDragDrop(args)
-            e.Effect = args.Effect
+            WithKeyState(e, AddressOf MyBase.OnDragDrop)
         End Sub
 
-        Private Shared Function WithKeyState(e As DragEventArgs) As DragEventArgs
-            If e.KeyState <> 0 Then Return e
+        Private Shared Sub WithKeyState(e As DragEventArgs, raise As Action(Of DragEventArgs))
+            If e.KeyState <> 0 Then raise(e) : Return
             Dim state As Integer = 0
             If (Control.MouseButtons And Windows.Forms.MouseButtons.Left) <> 0 Then state = state Or 1
             If (Control.MouseButtons And Windows.Forms.MouseButtons.Right) <> 0 Then state = state Or 2
@@ -104,8 +98,10 @@ Namespace ISH
             If (Control.ModifierKeys And Keys.Control) <> 0 Then state = state Or 8
             If (Control.MouseButtons And Windows.Forms.MouseButtons.Middle) <> 0 Then state = state Or 16
             If (Control.ModifierKeys And Keys.Alt) <> 0 Then state = state Or 32
-            Return New DragEventArgs(e.Data, state, e.X, e.Y, e.AllowedEffect, e.Effect)
-        End Function
+            Dim args As New DragEventArgs(e.Data, state, e.X, e.Y, e.AllowedEffect, e.Effect)
+            raise(args)
+            e.Effect = args.Effect
+        End Sub
 
         ''' <summary>Check box and combo box columns get the cells below, which format and parse as .NET's do.</summary>
         Protected Overrides Sub OnColumnAdded(e As DataGridViewColumnEventArgs)
