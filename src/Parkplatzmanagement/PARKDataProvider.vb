@@ -109,43 +109,50 @@ Public Class PARKDataProvider
             If VersionID > -1 Then
                 '26.8.09: TFS 2838: Entfernt, weil bei mehrfacher Verwendung des gleichen Plugins in einem Plan alle Gewerke eingefärbt werden, die im Plan vorkommen:
                 '15.7.10: TFS 13940: Doch anpassen:
+                ' The identifiers go to the query as parameters.
+                Dim pars As New List(Of System.Data.Common.DbParameter)
                 If GesId = String.Empty Then
                     ' With no GesId given, the identifiers are collected from the plan: the first
                     ' 14 characters of each object's RKVId in both trades, without duplicates.
+                    ' Objects with a shorter RKVId are skipped, as in PublishAll.
                     Dim ls As New List(Of String)
                     Dim objK As ArrayList = GetGObjsByGewerkId(ObjectKeyProvider.GewerkIds.P_Sonstige)
                     Dim objR As ArrayList = GetGObjsByGewerkId(ObjectKeyProvider.GewerkIds.Fluchtweg)
                     objK.AddRange(objR)
                     For Each objH As ISH.ISH2DEngine.ISHGraphObjects.ISHGBase In objK
                         '6.11.09: TFS: 3606: Anpassung wegen Fehler in export
-                        If Not ls.Contains(objH.RKVId.Substring(0, 14)) Then
+                        If objH.RKVId.Length >= 14 AndAlso Not ls.Contains(objH.RKVId.Substring(0, 14)) Then
                             ls.Add(objH.RKVId.Substring(0, 14))
                         End If
                     Next
                     For Each objI As String In ls
-                        ' This builds a quoted SQL list with doubled single quotes. For example
-                        ' ids X and O'K give "'X','O''K'".
-                        GesId = GesId & "'" & objI.Replace("'", "''") & "',"
+                        ' This builds the list of parameter names. For example two ids give
+                        ' "@gesid0,@gesid1".
+                        GesId = GesId & "@gesid" & pars.Count & ","
+                        pars.Add(m_ds.GetNewParameter("gesid" & pars.Count, objI))
                     Next
                     GesId = GesId.TrimEnd(","c)
                 End If
-                ' A single identifier passed in without quotes is escaped and wrapped: abc becomes
-                ' 'abc'.
-                If Not GesId.StartsWith("'") Then
-                    GesId = "'" & GesId.Replace("'", "''") & "'"
+                ' A single identifier passed in, or none found in the plan, is the one parameter
+                ' @gesid.
+                If pars.Count = 0 Then
+                    pars.Add(m_ds.GetNewParameter("gesid", GesId))
+                    GesId = "@gesid"
                 End If
 
                 'wenn gesid gefüllt ist, weiter
                 If GesId <> String.Empty Then
                     If AllowRead Then
                         Dim sqlget As String = My.Resources.Resources.sqlPublishAllInfo
-                        ' The placeholders in the resource query are replaced as text, not bound
-                        ' as parameters. Hence the quoting above.
+                        ' @gesid in the resource query becomes the list of parameter names above.
+                        ' The version id is an Integer and is replaced as text.
                         sqlget = sqlget.Replace("@gesid", GesId)
                         sqlget = sqlget.Replace("@versid", CStr(VersionID))
 
-                        Dim res As DataTable = m_ds.RunQuery(sqlget)
-                        PublishData(res.Select)
+                        Dim res As DataTable = m_ds.RunQuery(sqlget, pars.ToArray)
+                        ' Without ClearPrevData the elements published before stay (PublishAll
+                        ' publishes one group after the other): -2 clears nothing.
+                        PublishData(res.Select, If(ClearPrevData, -1, -2))
                     End If
                 End If
                 ' The colour refresh is sent even when reading is not allowed or no query ran.
@@ -153,10 +160,11 @@ Public Class PARKDataProvider
             End If
 
         Catch ex As Exception
-            ' On any failure the data source connection is closed and the error is swallowed.
+            ' On any failure the data source connection is closed and the error is shown.
             If (Not m_ds Is Nothing) Then
                 m_ds.CloseConnection()
             End If
+            ISH.LogHandler.ShowError(GetType(PARKDataProvider), "Fehler beim Veröffentlichen der Parkplatzdaten!", ex)
         End Try
 
     End Sub
@@ -195,6 +203,8 @@ Public Class PARKDataProvider
                 ht.Keys.CopyTo(objID, 0)
 
                 If Not objID Is Nothing Then
+                    ' The first call clears what was published before, the later ones add theirs.
+                    Dim ClearPrevData As Boolean = True
                     For Each gewIdent As String In objID
 
                         Dim version As DataTable = ISH.BLL.FMVersionLayer.GetVersionBestandByBerIdAndRKVId(m_ds, 6, gewIdent.Substring(0, 6))
@@ -205,7 +215,8 @@ Public Class PARKDataProvider
                         'TFS 2587: Änderung wegen neuer Datenstruktur
                         For Each row As DataRow In version.Rows
                             'ReadFlag aus Projektspezifischen Security Einstellungen übergeben
-                            PublishAllInternal(CInt(row("ID")), Secpol.AllowRead, False, gewIdent)
+                            PublishAllInternal(CInt(row("ID")), Secpol.AllowRead, ClearPrevData, gewIdent)
+                            ClearPrevData = False
                         Next
                     Next
                 End If
@@ -229,8 +240,8 @@ Public Class PARKDataProvider
 
     '4.8.09: TFS: 2587: Aktualisierung nicht automatisch: Sicherstellen, dass die richtigen Elemente aktualisiert werden:
     Public Function PublishData(ByVal data As System.Collections.IList, ByVal AbtId As Integer) As Integer Implements ISH.XMLStructure.IElementsDataProvider.PublishData
-        ' Any exception ends publishing silently. Spaces published before the failure keep their
-        ' new values and the rest keep their old ones.
+        ' Any exception ends publishing and is shown. Spaces published before the failure keep
+        ' their new values and the rest keep their old ones.
         Try
             Dim itemValues As New Dictionary(Of String, ISH.PropertyValue)
             Dim value As ISH.PropertyValue
@@ -260,8 +271,14 @@ Public Class PARKDataProvider
                 Next
             End If
             ' The unfiltered list is stored, so rows with an empty RKV_ID are also kept. They are
-            ' skipped when clearing.
-            oldResultDT = data
+            ' skipped when clearing. With AbtId -2 nothing was cleared, so the earlier rows stay in it.
+            If AbtId = -2 AndAlso Not oldResultDT Is Nothing Then
+                Dim allRows As New ArrayList(oldResultDT)
+                allRows.AddRange(data)
+                oldResultDT = allRows
+            Else
+                oldResultDT = data
+            End If
 
             'Elemente mit leerer Parkplatznummer (vom Client bei erstellung aber Daten noch nicht eingefügt NICHT veröffentlichen, sonst wird falscher text eingefärbt)
             Dim Templist As New ArrayList
@@ -425,6 +442,7 @@ Public Class PARKDataProvider
             'beschriften des grundrisses regenerieren
             m_PManager.PublishInformation(AnnotateAdress, PNParkMan, Nothing, Nothing)
         Catch ex As Exception
+            ISH.LogHandler.ShowError(GetType(PARKDataProvider), "Fehler beim Veröffentlichen der Parkplatzdaten!", ex)
         End Try
 
     End Function

@@ -108,6 +108,27 @@ Public Class HostTests
     End Sub
 
     <Test>
+    Public Sub PublishAllPublishesTheSpacesOfEveryGroupOfTheDrawing()
+        Start()
+        ' elements of a second floor and of a property whose id begins with a quote, each linked to a space
+        Const Floor2 As String = "100001-001-002-188-001", Quoted As String = "'10001-001-001-188-001"
+        Query("INSERT INTO T_FM_VERSION (NAME, BESTAND, VERSION, RKV_ID, BER_ID) VALUES ('Bestand', true, 1, '''10001', 6)")
+        Query("INSERT INTO T_FM_PARKPLATZ (VERSION_ID, PNUM, ABT_ID, IDENT, PNR) VALUES (3, 1, 1, 'Quote, Rosa', '2001')")
+        Query("INSERT INTO T_FM_PARKPLATZ_ZUWEISUNG (VERSION_ID, PNUM, RKV_ID) VALUES (3, 1, '''10001-001-001-188-001'), (1, 3, '" & Floor2 & "')")
+        For Each id As String In {Floor2, Quoted}
+            Host.Document.GraphDoc.GraphObjects.Add(New ISH.ISH2DEngine.ISHGraphObjects.ISHGBase(id, 188))
+        Next
+        Host.PublishAll()
+        Assert.That(Host.PublishedValues(Elem1), [Is].Not.Null, "the first group stays published")
+        Assert.That(Published(Host.PublishedValues(Floor2), "PARKManNutzerMB"), [Is].EqualTo("Berger, Eva"))
+        Assert.That(Published(Host.PublishedValues(Quoted), "PARKManNutzerMB"), [Is].EqualTo("Quote, Rosa"))
+        ' all links gone: the next PublishAll clears the elements of every group
+        Query("DELETE FROM T_FM_PARKPLATZ_ZUWEISUNG")
+        Host.PublishAll()
+        Assert.That({Elem1, Floor2, Quoted}.Select(Function(e) Host.PublishedValues(e)), Has.All.Null)
+    End Sub
+
+    <Test>
     Public Sub XMLDocChangedRefreshesTheView()
         Start()
         Ctl(Of ComboBox)("cmbAbteilung").SelectedValue = 1
@@ -125,6 +146,11 @@ Public Class HostTests
         Assert.That(Ctl(Of ComboBox)("cmbAbteilung").SelectedValue, [Is].EqualTo(1))
         Assert.That(IndexOf(Ctl(Of DataGridView)("dgParkplatz"), "IDENT", "Gruber, Franz"), [Is].GreaterThanOrEqualTo(0))
         Assert.That(Host.PublishedValues(Elem1), [Is].Not.Null)
+        ' an element with a short RKV id in the drawing: the spaces of the others are still published
+        Query("UPDATE T_FM_PARKPLATZ SET IDENT = 'Maier, Anne' WHERE IDENT = 'Maier, Anna'")
+        demo.GraphDoc.GraphObjects.Add(New ISH.ISH2DEngine.ISHGraphObjects.ISHGBase("100001-001", 188))
+        Host.PlugIn.XMLDocChanged(demo)
+        Assert.That(Published(Host.PublishedValues(Elem1), "PARKManNutzerMB"), Does.Contain("Maier, Anne"))
     End Sub
 
     <Test>
