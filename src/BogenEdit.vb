@@ -132,7 +132,7 @@ Public Class BogenEdit
             dgQualitaeten.DataSource = myDataTable
 
         Catch ex As System.Exception
-
+            MsgBox("Fehler beim Laden der Qualitäten!" & vbNewLine & ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 
@@ -308,6 +308,7 @@ Public Class BogenEdit
             .Text = "Parkplatzerhebung Anmerkung"
             .StartPosition = FormStartPosition.CenterParent
             .ShowDialog(Me)
+            .Dispose()
         End With
     End Sub
 
@@ -318,7 +319,8 @@ Public Class BogenEdit
             ' Names is read as "Vorname Nachname", and only the first two space-separated parts
             ' are used.
             tbVname.Text = pselect.Names.Split(" "c)(0)
-            tbFName.Text = pselect.Names.Split(" "c)(1)
+            ' A single name has no second part and leaves Nachname empty.
+            tbFName.Text = If(pselect.Names.Contains(" "), pselect.Names.Split(" "c)(1), "")
             ' A picked person locks the name fields. loesen_click unlocks them.
             tbVname.ReadOnly = True
             tbFName.ReadOnly = True

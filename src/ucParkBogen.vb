@@ -91,6 +91,8 @@ Public Class ucParkBogen
             m_datasource.CloseConnection()
         Catch ex As Exception
             If Not m_datasource Is Nothing Then m_datasource.CloseConnection()
+            dgLIG.ResumeLayout()
+            MsgBox("Fehler beim Laden der Liegenschaften!" & vbNewLine & ex.Message, MsgBoxStyle.Critical)
         End Try
         Me.colDatW.ValuesAreIcons = True
     End Sub
@@ -158,7 +160,7 @@ Public Class ucParkBogen
         Try
             m_objectDataAdapter.Fill(ds)
         Catch ex As Exception
-
+            MsgBox("Fehler beim Laden der Bögen!" & vbNewLine & ex.Message, MsgBoxStyle.Critical)
         End Try
         If Not ds.Tables.Count = 0 AndAlso Not ds.Tables(0).Rows.Count = 0 Then
             For Each dr As Data.DataRow In ds.Tables(0).Rows
@@ -248,6 +250,7 @@ Public Class ucParkBogen
 
             m_datasource.CloseConnection()
         Catch ex As Exception
+            If Not m_datasource Is Nothing Then m_datasource.CloseConnection()
             MsgBox("Fehler beim Laden der Filterwerte!" & vbNewLine & ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
@@ -312,6 +315,8 @@ Public Class ucParkBogen
             cmd.Dispose()
             m_datasource.CloseConnection()
         Catch ex As Exception
+            If Not m_datasource Is Nothing Then m_datasource.CloseConnection()
+            MsgBox("Fehler beim Filtern der Liegenschaften!" & vbNewLine & ex.Message, MsgBoxStyle.Critical)
         End Try
     End Function
 
@@ -629,6 +634,7 @@ Public Class ucParkBogen
             End If
 
         Catch ex As Exception
+            MsgBox("Fehler beim Öffnen des Berichtsfensters!" & vbNewLine & ex.Message, MsgBoxStyle.Critical, "Berichte...")
         End Try
     End Sub
 
