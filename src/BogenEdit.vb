@@ -232,7 +232,11 @@ Public Class BogenEdit
                 For Each row In m_datatable.Rows
                     Select Case row.RowState
                         Case DataRowState.Added
-                            FMParkplatzLayer.InsertParkplatzbogenDatatable(m_datasource, row("erhebungsid"), row("qid"), row("anzahl"), row("kosten"), row("beschreibung"), m_uid)
+                            ' m_bogenID, not erhebungsid: rows added before a new survey existed are
+                            ' sent here when its first save stopped partway.
+                            FMParkplatzLayer.InsertParkplatzbogenDatatable(m_datasource, m_bogenID, row("qid"), row("anzahl"), row("kosten"), row("beschreibung"), m_uid)
+                            ' Accepted at once, so a retry after an error does not insert it again.
+                            row.AcceptChanges()
                         Case DataRowState.Modified
                             ' The decimal comma is turned into a point for the update, so "12,50"
                             ' becomes "12.50".
@@ -244,6 +248,9 @@ Public Class BogenEdit
                 ' This line is reached only if every call above returned without throwing. It
                 ' clears the row states so the next save does not send the same rows again.
                 m_datatable.AcceptChanges()
+                ' Reloaded so that the rows inserted above carry their IDs for a later change or
+                ' delete.
+                FillDgQuality()
 
             ElseIf m_ModeEnum = ModeEnumErhebung.neu Then
                 ' The Objekt-ID must be numeric and greater than zero. This means "000" cannot be
@@ -258,7 +265,7 @@ Public Class BogenEdit
 
             End If
         Catch ex As System.Exception
-
+            MsgBox("Fehler beim Speichern der Parkplatzerhebung!" & vbNewLine & ex.Message, MsgBoxStyle.Critical, "Fehler...")
         End Try
     End Sub
 
@@ -299,7 +306,17 @@ Public Class BogenEdit
         ' A new survey is saved first so that the remark form gets a real survey ID. The state of
         ' cmdSave tells that form whether writing is allowed.
         If m_ModeEnum = ModeEnumErhebung.neu Then
-            SaveParkplatzerhebung()
+            ' The same Objekt-ID check as on saving comes before the insert.
+            If Not (IsNumeric(tbObjID.Text) AndAlso CDbl(tbObjID.Text) > 0) Then
+                MsgBox("Objekt-ID muß eine Zahl sein!", MsgBoxStyle.Exclamation)
+                Exit Sub
+            End If
+            Try
+                SaveParkplatzerhebung()
+            Catch ex As System.Exception
+                MsgBox("Fehler beim Speichern der Parkplatzerhebung!" & vbNewLine & ex.Message, MsgBoxStyle.Critical, "Fehler...")
+                Exit Sub
+            End Try
         End If
 
         Dim Form As New Anmerkung(m_datasource, m_bogenID, cmdSave.Enabled)
@@ -338,11 +355,21 @@ Public Class BogenEdit
     End Sub
     Private Sub SaveParkplatzerhebung()
 
-        FMParkplatzLayer.InsertParkplatzbogen(m_datasource, tbLiegID.Text, tbObjID.Text, CInt(cbDienststellen.SelectedValue), tbVname.Text, tbFName.Text, tbTel.Text, tbEmail.Text, tbPnr.Text, tbDVNR.Text, tbAnmerkung.Text, m_uid)
-        ' The new survey's ID is taken as the highest ID after the insert. From here on, m_bogenID
-        ' refers to that survey.
-        Dim myid As Integer = FMParkplatzLayer.GetMaxIDParkplatzerhebung(m_datasource)
+        Dim myid As Integer
+        ' The insert and the query for its ID share one open connection, so @@IDENTITY is the ID
+        ' this insert produced, even when another user inserts a survey at the same moment.
+        m_datasource.OpenConnection()
+        Try
+            FMParkplatzLayer.InsertParkplatzbogen(m_datasource, tbLiegID.Text, tbObjID.Text, CInt(cbDienststellen.SelectedValue), tbVname.Text, tbFName.Text, tbTel.Text, tbEmail.Text, tbPnr.Text, tbDVNR.Text, tbAnmerkung.Text, m_uid)
+            myid = CInt(m_datasource.RunQuery("SELECT @@IDENTITY").Rows(0)(0))
+        Finally
+            m_datasource.CloseConnection()
+        End Try
+        ' From here on, m_bogenID refers to the new survey.
         m_bogenID = myid
+        ' Switching to edit mode as soon as the survey exists makes a second save, or a retry
+        ' after an error below, update this survey instead of inserting it again.
+        m_ModeEnum = ModeEnumErhebung.bearbeiten
 
         Dim row As DataRow
         For Each row In m_datatable.Rows
@@ -351,14 +378,15 @@ Public Class BogenEdit
                     ' Rows added before the survey existed carry the old m_bogenID in erhebungsid,
                     ' so myid is passed instead.
                     FMParkplatzLayer.InsertParkplatzbogenVergebuehrung(m_datasource, myid, row("qid"), row("anzahl"), row("kosten"), row("beschreibung"), m_uid)
+                    ' Accepted at once, so a retry after an error does not insert it again.
+                    row.AcceptChanges()
 
             End Select
         Next row
 
-        ' Switching to edit mode makes a second save update this survey instead of inserting it
-        ' again.
-        m_ModeEnum = ModeEnumErhebung.bearbeiten
         m_datatable.AcceptChanges()
+        ' Reloaded so that the rows inserted above carry their IDs for a later change or delete.
+        FillDgQuality()
     End Sub
 
     Private Sub Berechtigung()

@@ -167,6 +167,85 @@ Public Class SurveyTests
     End Sub
 
     <Test>
+    Public Sub NewSurveyFailedSaveIsShownAndTheRetrySavesEachLineOnce()
+        OpenSurveys()
+        SelectProperty("100001")
+        WhenShownLater(Of BogenEdit)(
+            Sub(f)
+                Dlg(Of TextBox)(f, "tbObjID").Text = "002"
+                For Each kosten As String In {"5", "99999999999"}
+                    Dlg(Of TextBox)(f, "tbAnzahl").Text = "1"
+                    Dlg(Of TextBox)(f, "tbKosten").Text = kosten
+                    Click(f, "cmdAdd")
+                Next
+                AnswerBoxes(DialogResult.OK, DialogResult.OK)
+                Click(f, "cmdSave")
+                ' The cost too big for the database is corrected in the grid, then saved again.
+                Dim dg As DataGridView = Dlg(Of DataGridView)(f, "dgQualitaeten")
+                dg.CurrentCell = dg.Rows(1).Cells("colKosten")
+                dg.BeginEdit(True)
+                dg.EditingControl.Text = "9"
+                dg.CurrentCell = dg.Rows(0).Cells("colKosten")
+                Click(f, "cmdSave")
+                Click(f, "cmdClose")
+            End Sub)
+        SurveyMenu(-1, "cmsBogenAdd")
+        Pump(500)
+
+        Assert.That(Boxes(0), Does.Contain("Fehler beim Speichern"))
+        Assert.That(Boxes(1), Does.Contain("erfolgreich"))
+        Dim lines As DataTable = Query("SELECT e.ID, v.KOSTEN FROM T_FM_PARKPLATZERHEBUNG e " &
+                                       "LEFT JOIN T_FM_PARKPLATZERHEBUNG_VERGEBUEHRUNGEN v ON v.ERHEBUNGSID = e.ID WHERE e.ID > 2 ORDER BY v.ID")
+        Assert.That(lines.Rows.Cast(Of DataRow).Select(Function(l) String.Join("/", l.ItemArray)), [Is].EqualTo({"3/5.00", "3/9.00"}))
+    End Sub
+
+    <Test>
+    Public Sub NewSurveyKeepsItsFeeLineWhenAnotherUserAddsASurveyMeanwhile()
+        ' Another user's survey is inserted right after this one: each insert waits for a lock
+        ' that the other user holds until its own insert is done.
+        Dim other As New ISH.XMLStructure.ISHDataSource(ISH.XMLStructure.ISHDataSource.ConnectionStringFromSetting())
+        other.OpenConnection()
+        other.RunQuery("SELECT pg_try_advisory_lock(20091)")
+        Query("CREATE FUNCTION wait20091() RETURNS trigger LANGUAGE plpgsql AS 'BEGIN PERFORM pg_advisory_xact_lock(20091); RETURN NULL; END'; " &
+              "CREATE TRIGGER wait20091 AFTER INSERT ON T_FM_PARKPLATZERHEBUNG FOR EACH ROW EXECUTE FUNCTION wait20091()")
+        Dim otherUser As New Threading.Thread(
+            Sub()
+                For i As Integer = 1 To 500
+                    If CInt(other.RunQuery("SELECT count(*) FROM pg_locks WHERE locktype = 'advisory' AND objid = 20091 AND NOT granted").Rows(0)(0)) > 0 Then
+                        other.RunQuery("INSERT INTO T_FM_PARKPLATZERHEBUNG (LIEGID) VALUES ('100002')")
+                        Exit For
+                    End If
+                    Threading.Thread.Sleep(20)
+                Next
+                other.RunQuery("SELECT pg_advisory_unlock(20091)")
+            End Sub) With {.IsBackground = True}
+        otherUser.Start()
+        Try
+            OpenSurveys()
+            SelectProperty("100001")
+            WhenShownLater(Of BogenEdit)(
+                Sub(f)
+                    Dlg(Of TextBox)(f, "tbObjID").Text = "002"
+                    Dlg(Of TextBox)(f, "tbAnzahl").Text = "3"
+                    Dlg(Of TextBox)(f, "tbKosten").Text = "4"
+                    Click(f, "cmdAdd")
+                    AnswerBoxes(DialogResult.OK)
+                    Click(f, "cmdSave")
+                    Click(f, "cmdClose")
+                End Sub)
+            SurveyMenu(-1, "cmsBogenAdd")
+            Pump(500)
+        Finally
+            otherUser.Join()
+            other.CloseConnection()
+            Query("DROP TRIGGER wait20091 ON T_FM_PARKPLATZERHEBUNG; DROP FUNCTION wait20091()")
+        End Try
+
+        Dim s As DataTable = Query("SELECT e.LIEGID, e.OBJEKT_ID FROM T_FM_PARKPLATZERHEBUNG e JOIN T_FM_PARKPLATZERHEBUNG_VERGEBUEHRUNGEN v ON v.ERHEBUNGSID = e.ID WHERE e.ID > 2")
+        Assert.That(s.Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString() & "-" & r(1).ToString()), [Is].EqualTo({"100001-002"}))
+    End Sub
+
+    <Test>
     Public Sub EditSurveyFeeLinesAndPerson()
         Query("INSERT INTO T_FM_PARKPLATZERHEBUNG_VERGEBUEHRUNGEN (ERHEBUNGSID, QID, ANZAHL, KOSTEN, BESCHREIBUNG) VALUES (1, 5, 1, 5, 'Weg')")
         OpenSurveys()

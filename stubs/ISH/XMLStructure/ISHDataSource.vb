@@ -76,8 +76,8 @@ Namespace ISH.XMLStructure
 
     End Class
 
-    ''' <summary>The connection the data source hands out: commands it creates map the one
-    ''' SQL Server statement form that PostgreSQL can't parse (see SqlServerCommand).</summary>
+    ''' <summary>The connection the data source hands out: commands it creates map the
+    ''' SQL Server forms that PostgreSQL can't parse (see SqlServerCommand).</summary>
     Friend Class SqlServerConnection
         Inherits DbConnection
 
@@ -144,7 +144,8 @@ Namespace ISH.XMLStructure
 
     ''' <summary>A command whose text is mapped from SQL Server's
     ''' "UPDATE T SET T.col = … FROM T INNER JOIN U ON (…) WHERE …" to PostgreSQL's
-    ''' "UPDATE T SET col = … FROM U WHERE (…) AND …"; any other text passes unchanged.</summary>
+    ''' "UPDATE T SET col = … FROM U WHERE (…) AND …", and @@IDENTITY (the last identity value
+    ''' this connection produced) to lastval(); any other text passes unchanged.</summary>
     Friend Class SqlServerCommand
         Inherits DbCommand
 
@@ -161,6 +162,7 @@ Namespace ISH.XMLStructure
         End Sub
 
         Friend Shared Function MapStatement(sql As String) As String
+            sql = Regex.Replace(sql, "@@IDENTITY\b", "lastval()", RegexOptions.IgnoreCase)
             Dim m As Match = UpdateFromJoin.Match(sql)
             If Not m.Success Then Return sql
             Dim table As String = m.Groups(1).Value
