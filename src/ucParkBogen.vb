@@ -469,7 +469,7 @@ Public Class ucParkBogen
     ''' <summary>
     ''' Merging creates one new survey from the checked ones, copies every quality line of all
     ''' checked surveys into it, and only then sets the end date on the old ones. If it stops
-    ''' partway, the earlier steps stay done.
+    ''' partway, the earlier steps stay done; the error is shown and the list reloaded.
     ''' </summary>
     Private Sub cmsBoegenMerge_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmsBoegenMerge.Click
         Try
@@ -494,6 +494,9 @@ Public Class ucParkBogen
                 ' the checked IDs.
                 Dim dr_newBogen As Data.DataRow = GetAllParkplatzerhebungsdatenIDs(m_datasource, ParamPkDIn).Rows(0)
 
+                ' The insert and the query for its ID share one open connection, so @@IDENTITY is
+                ' the new survey's ID even when another user inserts a survey at the same moment.
+                m_datasource.OpenConnection()
                 Call InsertParkplatzbogen(m_datasource, dr_newBogen("liegid").ToString, _
                                                         dr_newBogen("objekt_id").ToString, _
                                                         dr_newBogen("dst_id"), _
@@ -505,9 +508,8 @@ Public Class ucParkBogen
                                                         dr_newBogen("dvernr").ToString, _
                                                         dr_newBogen("anmerkung").ToString, m_uid)
 
-                ' The new survey's ID is read as the highest survey ID directly after the insert,
-                ' so no other survey may be inserted in between.
-                Dim NewBiD As Integer = ISH.BLL.FMParkplatzLayer.GetMaxIDParkplatzerhebung(m_datasource)
+                Dim NewBiD As Integer = CInt(m_datasource.RunQuery("SELECT @@IDENTITY").Rows(0)(0))
+                m_datasource.CloseConnection()
 
                 For Each dr As Data.DataRow In dtQualites.Rows
                     Call InsertParkplatzbogenDatatable(m_datasource, _
@@ -525,7 +527,9 @@ Public Class ucParkBogen
                 MsgBox("Zum zusammenführen müssen Sie mehrere Bögen auswählen!", MsgBoxStyle.Exclamation)
             End If
         Catch ex As Exception
-
+            If Not m_datasource Is Nothing Then m_datasource.CloseConnection()
+            MsgBox("Fehler beim Zusammenführen der Bögen!" & vbNewLine & ex.Message, MsgBoxStyle.Critical)
+            Call FillDgObj()
         End Try
     End Sub
 

@@ -317,6 +317,25 @@ Public Class SurveyTests
     End Sub
 
     <Test>
+    Public Sub MergeFailingPartwayIsShownAndTheListReloaded()
+        ' Copying the fee lines fails after the new survey is inserted.
+        Query("ALTER TABLE T_FM_PARKPLATZERHEBUNG_VERGEBUEHRUNGEN RENAME COLUMN CHDAT TO CHDAT_OLD")
+        Try
+            OpenSurveys()
+            SelectProperty("100001")
+            Dim obj As DataGridView = B(Of DataGridView)("dgOBJ")
+            obj.Rows(0).Cells("colCkBoegen").Value = True
+            obj.Rows(1).Cells("colCkBoegen").Value = True
+            AnswerBoxes(DialogResult.OK)
+            SurveyMenu(0, "cmsBoegenMerge")
+            Assert.That(Boxes.Single(), Does.Contain("Fehler beim Zusammenführen"))
+            Assert.That(Ids(obj, "ID"), Does.Contain("3"))
+        Finally
+            Query("ALTER TABLE T_FM_PARKPLATZERHEBUNG_VERGEBUEHRUNGEN RENAME COLUMN CHDAT_OLD TO CHDAT")
+        End Try
+    End Sub
+
+    <Test>
     Public Sub ReportsForTickedPropertiesOrSurveys()
         OpenSurveys()
         AnswerBoxes(DialogResult.OK)
