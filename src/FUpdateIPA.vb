@@ -102,8 +102,6 @@ Public Class FUpdateIPA
 
         'Alle Objekte ermitteln und sortieren
         m_ObjIds = ISH.BLL.Common.ObjectKeyProvider.GetObjIds_FromROOMs_Arr()
-        ' After sorting, m_ObjIds(0) is the lowest id. FillVersionList needs at least one id with
-        ' six or more characters.
         System.Array.Sort(m_ObjIds)
 
         'Liste befüllen
@@ -112,10 +110,11 @@ Public Class FUpdateIPA
 
     Private Sub FillVersionList()
         If m_Versions IsNot Nothing AndAlso m_Versions.Rows.Count > 0 Then
-            Dim dtVersionBerId As DataTable = FMVersionLayer.GetVersionsByBerIdAndRKVId(Me.m_DataSource, 6, m_ObjIds(0).Substring(0, 6), False)
             For Each drVersion As DataRow In m_Versions.Rows
                 'Rechte zum Schreiben prüfen
                 Dim RKV_ID As String = drVersion.Item("RKV_ID") & ""
+                ' The versions of the row's own project.
+                Dim dtVersionBerId As DataTable = FMVersionLayer.GetVersionsByBerIdAndRKVId(Me.m_DataSource, 6, RKV_ID, False)
 
                 'Rechte rausholen und Einstagsfliege dafür aufmachen...
                 Dim secPolBestand As LROOESecurityPolicy
@@ -142,11 +141,17 @@ Public Class FUpdateIPA
                             liTemp.BackColor = Color.Gainsboro
                             liTemp.SubItems.Add("Nein")
                         End If
+                    Else
+                        ' A version no longer found keeps its cells, greyed and not marked.
+                        liTemp.BackColor = Color.Gainsboro
+                        liTemp.SubItems.Add("")
+                        liTemp.SubItems.Add("Nein")
                     End If
                 End If
             Next
-            ' Selecting the first item raises SelectedIndexChanged, which fills cmbVersion for it.
-            Me.lstVersion.Items(0).Selected = True
+            ' Selecting the first item raises SelectedIndexChanged, which fills cmbVersion for it. Without
+            ' write rights on any version the list stays empty.
+            If Me.lstVersion.Items.Count > 0 Then Me.lstVersion.Items(0).Selected = True
             Check4Update()
         Else
             MsgBox("Es wurden noch keine Versionen angelegt!", MsgBoxStyle.Exclamation, "Versionen...")
@@ -189,6 +194,8 @@ Public Class FUpdateIPA
                 If dvTemp IsNot Nothing AndAlso dvTemp.Count > 0 Then
                     Me.cmbVersion.Enabled = True
                     Me.cmbVersion.DataSource = dvTemp
+                    ' The combo shows the item's own version, the one the update will use.
+                    Me.cmbVersion.SelectedValue = li.Tag
 
                 Else
                     Me.cmbVersion.Text = "keine Version vorhanden!"
@@ -217,7 +224,7 @@ Public Class FUpdateIPA
     End Sub
 
     Private Sub cmbVersion_SelectedValueChanged(sender As Object, e As System.EventArgs) Handles cmbVersion.SelectedValueChanged
-        If m_EnableEvents AndAlso Me.cmbVersion.SelectedValue IsNot Nothing AndAlso Not IsDBNull(Me.cmbVersion.SelectedValue) Then
+        If m_EnableEvents AndAlso Me.lstVersion.SelectedItems.Count > 0 AndAlso Me.cmbVersion.SelectedValue IsNot Nothing AndAlso Not IsDBNull(Me.cmbVersion.SelectedValue) Then
             ' The update later reads this Tag, so the version chosen here is the one that gets
             ' updated.
             Me.lstVersion.SelectedItems(0).Tag = Me.cmbVersion.SelectedValue

@@ -1,5 +1,7 @@
 Imports ISH.BLL
 Imports ISH.BLL.LROOE
+Imports ISH.ISH2DEngine.ISHGraphObjects
+Imports ISH.XMLStructure.XMLDocument
 
 ''' <summary>The main view's dialogs (jobs 13 to 16): parking types, departments, version management,
 ''' update from personnel data.</summary>
@@ -218,13 +220,34 @@ Public Class DialogTests
     Private Function UpdateFromPersonnelData() As String
         Dim listed As String = ""
         WhenShown(Of GarlaRen.FUpdateIPA)(Sub(f)
-                                               listed = String.Join(",", From li As ListViewItem In Field(Of ListView)(f, "lstVersion").Items Select li.SubItems(1).Text & "=" & li.SubItems(2).Text)
+                                               listed = VersionList(f)
                                                ClickLater(f, "cmdUpdate")
                                            End Sub)
         AnswerBoxes(DialogResult.OK)
         WhenShown(Of GarlaRen.FUpdateIPA)(Sub(f) Field(Of Button)(f, "cmdClose").PerformClick())
         Ctl(Of Button)("cmdUpdateIPA").PerformClick()
         Return listed
+    End Function
+
+    Private Shared Function VersionList(f As GarlaRen.FUpdateIPA) As String
+        Return String.Join(",", From li As ListViewItem In Field(Of ListView)(f, "lstVersion").Items Select li.SubItems(1).Text & "=" & li.SubItems(2).Text)
+    End Function
+
+    ''' <summary>Opens the update from personnel data, takes the user's steps on it and closes it; returns the list as
+    ''' it is then, or the error that a step met.</summary>
+    Private Function OpenUpdateFromPersonnelData(Optional steps As Action(Of GarlaRen.FUpdateIPA) = Nothing) As String
+        Dim result As String = Nothing
+        WhenShown(Of GarlaRen.FUpdateIPA)(Sub(f)
+                                               Try
+                                                   If steps IsNot Nothing Then steps(f)
+                                                   result = VersionList(f)
+                                               Catch ex As Exception
+                                                   result = ex.Message
+                                               End Try
+                                               f.Close()
+                                           End Sub)
+        Ctl(Of Button)("cmdUpdateIPA").PerformClick()
+        Return result
     End Function
 
     Private Const PersonnelChanges As String = "UPDATE T_FMS_PERSON SET FNAM = 'Lang ', IDENT = 'Lang, Anna', DSTNRZK = 'B1' WHERE PNR = '1001';" &
@@ -249,6 +272,41 @@ Public Class DialogTests
         Assert.That(UpdateFromPersonnelData(), [Is].EqualTo("Bestand (Bestand)=Ja,Planung=Nein"))
         Assert.That(Boxes(0), Does.Contain("Es wurden 4 Einträge aktualisiert"))
         Assert.That(Rows("SELECT FNAM FROM T_FM_PARKPLATZ WHERE VERSION_ID = 2"), [Is].EqualTo("Maier"))
+    End Sub
+
+    <Test>
+    Public Sub UpdateFromPersonnelData_VersionsOfTheRowsPropertyAndOneDeletedMeanwhile()
+        Start(New XMLDoc({New ISHGBase("100000-001-001-001-001", 1), New ISHGBase("100001-001-001-188-001", 188)}))
+        Assert.That(OpenUpdateFromPersonnelData(), [Is].EqualTo("Bestand (Bestand)=Ja,Planung=Ja"))
+        Query("DELETE FROM T_FM_VERSION WHERE ID = 2")
+        Assert.That(OpenUpdateFromPersonnelData(), [Is].EqualTo("Bestand (Bestand)=Ja,=Nein"))
+    End Sub
+
+    <Test>
+    Public Sub UpdateFromPersonnelData_NoVersionListedWithoutWriteRights()
+        LROOESecurityProvider.PolicyOverrides("Parkplatzmanagement_Bestand") = New LROOESecurityPolicy(True, False, 100)
+        LROOESecurityProvider.PolicyOverrides("Parkplatzmanagement_Planung") = New LROOESecurityPolicy(True, False, 100)
+        Start()
+        Dim canUpdate As Boolean = True
+        Assert.That(OpenUpdateFromPersonnelData(Sub(f) canUpdate = Field(Of Button)(f, "cmdUpdate").Enabled), [Is].Empty)
+        Assert.That(canUpdate, [Is].False)
+    End Sub
+
+    <Test>
+    Public Sub UpdateFromPersonnelData_ComboShowsTheChosenVersion_PickWithoutSelectionChangesNothing()
+        Start()
+        Dim shown As String = ""
+        Dim listed As String = OpenUpdateFromPersonnelData(Sub(f)
+                                                               Dim lv As ListView = Field(Of ListView)(f, "lstVersion")
+                                                               Dim cmb As ComboBox = Field(Of ComboBox)(f, "cmbVersion")
+                                                               lv.SelectedItems.Clear()
+                                                               lv.Items(1).Selected = True
+                                                               shown = cmb.Text
+                                                               lv.SelectedItems.Clear()
+                                                               cmb.SelectedIndex = 0
+                                                           End Sub)
+        Assert.That(shown, [Is].EqualTo("Planung"))
+        Assert.That(listed, [Is].EqualTo("Bestand (Bestand)=Ja,Planung=Ja"))
     End Sub
 
     <Test>
