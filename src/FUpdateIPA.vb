@@ -28,11 +28,12 @@ Public Class FUpdateIPA
 
         'zuerst eintragen...
         Dim trans As System.Data.Common.DbTransaction = Nothing
+        Dim cmd As System.Data.Common.DbCommand = Nothing
         Try
             cmdClose.Enabled = False
             cmdUpdate.Enabled = False
             Me.m_DataSource.OpenConnection()
-            Dim cmd As System.Data.Common.DbCommand = Me.m_DataSource.Connection.CreateCommand
+            cmd = Me.m_DataSource.Connection.CreateCommand
             Dim lRowsAffected As Integer = 0
             trans = Me.m_DataSource.Connection.BeginTransaction()
 
@@ -61,7 +62,6 @@ Public Class FUpdateIPA
             ' The commit runs only after every version has succeeded. Any exception rolls back the
             ' earlier versions too.
             trans.Commit()
-            cmd.Dispose()
 
             MsgBox("Update erfolgreich durchgeführt!" & vbCrLf & "Es wurden " & lRowsAffected & " Einträge aktualisiert!", MsgBoxStyle.Information, "Update...")
         Catch ex As Exception
@@ -75,6 +75,9 @@ Public Class FUpdateIPA
         ' The Catch does not rethrow, so cleanup and re-enabling run on both success and failure.
         If trans IsNot Nothing Then
             trans.Dispose()
+        End If
+        If cmd IsNot Nothing Then
+            cmd.Dispose()
         End If
         If Me.m_DataSource IsNot Nothing Then
             Me.m_DataSource.CloseConnection()
