@@ -88,6 +88,8 @@ Public Class ParkAddTyp
             ' Runs only after every update succeeded. If one update throws, the rows stay
             ' Modified, and the next save writes them all again, including ones already stored.
             m_datatable.AcceptChanges()
+            ' AcceptChanges raises RowChanged, which enables Save again; nothing is pending now.
+            cmdSave.Enabled = False
 
             MsgBox("Änderungen wurden erfolgreich gespeichert!", MsgBoxStyle.Information, "Speichern...")
         Catch ex As Exception
@@ -130,6 +132,7 @@ Public Class ParkAddTyp
             End If
         Catch ex As Exception
             m_DataSource.CloseConnection()
+            MsgBox("Fehler beim Anlegen des Parkplatztyps!" & vbNewLine & ex.Message, MsgBoxStyle.Critical, "Fehler...")
         End Try
     End Sub
 
@@ -179,8 +182,8 @@ Public Class ParkAddTyp
                         End If
                     End If
                 End If
-                m_DataSource.CloseConnection()
             End If
+            m_DataSource.CloseConnection()
         Catch ex As Exception
             m_DataSource.CloseConnection()
         End Try

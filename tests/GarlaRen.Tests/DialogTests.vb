@@ -72,12 +72,11 @@ Public Class DialogTests
                                            End Sub)
         AnswerBoxes(DialogResult.Yes)
         WhenShown(Of GarlaRen.ParkAddTyp)(Sub(f) ClickLater(f, "cmdClose"))
-        AnswerBoxes(DialogResult.No)
 
         Ctl(Of Button)("cmdPTypeAdd").PerformClick()
 
         Assert.That(listed, [Is].EqualTo("Garage,PKW"))
-        AssertBoxes("Parkplatztyp", "erfolgreich angelegt", "noch einem Parkplatz zugeordnet", "erfolgreich gespeichert", "wirklich löschen", "speichern?")
+        AssertBoxes("Parkplatztyp", "erfolgreich angelegt", "noch einem Parkplatz zugeordnet", "erfolgreich gespeichert", "wirklich löschen")
         Assert.That(renamed, [Is].EqualTo(1))
         Assert.That(Count("SELECT count(*) FROM T_FM_PARKPLATZTYP"), [Is].EqualTo(2))
         Assert.That(CType(Ctl(Of DataGridViewComboBoxColumn)("colPP_Parktyp").DataSource, DataTable).Rows.Count, [Is].EqualTo(2))
