@@ -108,6 +108,8 @@ Public Class ParkAddTyp
                 Select Case Result
                     Case (MsgBoxResult.Yes)
                         cmdSave_Click(Nothing, Nothing)
+                        ' A failed save keeps the renames pending; they are not reloaded away.
+                        If m_datatable.GetChanges() IsNot Nothing Then Exit Sub
                 End Select
 
                 Select Case Result
@@ -142,9 +144,11 @@ Public Class ParkAddTyp
         Select Case Result
             Case (MsgBoxResult.Yes)
                 cmdSave_Click(Nothing, Nothing)
+                ' A failed save keeps the renames pending, and the dialog open with them.
+                If m_datatable.GetChanges() IsNot Nothing Then Exit Sub
         End Select
 
-        ' Only Cancel keeps the dialog open. No and Ignore close it without saving.
+        ' Cancel keeps the dialog open. No and Ignore close it without saving.
         Select Case Result
             Case Is <> MsgBoxResult.Cancel
                 Close()
@@ -177,8 +181,18 @@ Public Class ParkAddTyp
                         MsgBox("Der Parkplatztyp ist noch einem Parkplatz zugeordnet.", MsgBoxStyle.Information)
                     Else
                         If MsgBox("Wollen Sie den Eintrag wirklich löschen?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question) = MsgBoxResult.Yes Then
-                            FMParkplatzLayer.DeleteParkplatztyp(m_DataSource, CInt(row.Cells(colID.Name).Value))
-                            FillTypeDG()
+                            ' The grid is reloaded after deleting, which drops unsaved renames, so the
+                            ' user is asked first. A failed save keeps the renames and the type. The ID is
+                            ' read before saving, which may rebuild the grid's rows.
+                            Dim ID As Integer = CInt(row.Cells(colID.Name).Value)
+                            Dim Result As MsgBoxResult = AskSave()
+                            If Result = MsgBoxResult.Yes Then cmdSave_Click(Nothing, Nothing)
+                            If Result = MsgBoxResult.Cancel Then
+                                CancelProcess()
+                            ElseIf Result <> MsgBoxResult.Yes OrElse m_datatable.GetChanges() Is Nothing Then
+                                FMParkplatzLayer.DeleteParkplatztyp(m_DataSource, ID)
+                                FillTypeDG()
+                            End If
                         End If
                     End If
                 End If

@@ -82,6 +82,55 @@ Public Class DialogTests
         Assert.That(CType(Ctl(Of DataGridViewComboBoxColumn)("colPP_Parktyp").DataSource, DataTable).Rows.Count, [Is].EqualTo(2))
     End Sub
 
+    ''' <summary>Types a new name into a type's cell and leaves the row, as a user does.</summary>
+    Private Shared Sub Rename(g As DataGridView, bez As String, newBez As String)
+        Dim i As Integer = IndexOf(g, "BEZ", bez)
+        g.CurrentCell = g.Rows(i).Cells("colTyp")
+        g.BeginEdit(True)
+        g.EditingControl.Text = newBez
+        g.CurrentCell = g.Rows(If(i = 0, 1, 0)).Cells("colTyp")
+    End Sub
+
+    ''' <summary>Closes the parking type dialog after some seconds: a box or step that the test waits for and that
+    ''' never comes fails the test instead of stopping it.</summary>
+    Private Shared Function Watchdog() As Timer
+        Dim t As New Timer() With {.Interval = 10000, .Enabled = True}
+        AddHandler t.Tick, Sub() Application.OpenForms.OfType(Of GarlaRen.ParkAddTyp)().ToList().ForEach(Sub(x) x.Close())
+        Return t
+    End Function
+
+    <Test>
+    Public Sub ParkingTypes_PendingRenameKeptOnDeleteAndOnAFailedSave()
+        Query("INSERT INTO T_FM_PARKPLATZTYP (BEZ, RKV_ID) VALUES ('Motorrad', '100001');" &
+              "ALTER TABLE T_FM_PARKPLATZTYP ADD CONSTRAINT NoKrad CHECK (BEZ <> 'Krad')")
+        Try
+            Start()
+            Dim kept As String = ""
+            WhenShown(Of GarlaRen.ParkAddTyp)(Sub(f)
+                                                   Rename(Field(Of DataGridView)(f, "dgAbt"), "Garage", "Carport")
+                                                   ClickCellLater(f, Field(Of DataGridView)(f, "dgAbt"), "colDelete", "Motorrad")
+                                               End Sub)
+            AnswerBoxes(DialogResult.Yes, DialogResult.Yes, DialogResult.OK)
+            WhenShown(Of GarlaRen.ParkAddTyp)(Sub(f)
+                                                   Rename(Field(Of DataGridView)(f, "dgAbt"), "Carport", "Krad")
+                                                   ClickLater(f, "cmdClose")
+                                               End Sub)
+            AnswerBoxes(DialogResult.Yes, DialogResult.OK)
+            WhenShown(Of GarlaRen.ParkAddTyp)(Sub(f)
+                                                   kept = String.Join(",", From r As DataGridViewRow In Field(Of DataGridView)(f, "dgAbt").Rows Select CStr(r.Cells("colTyp").Value))
+                                                   f.Close()
+                                               End Sub)
+            Using Watchdog()
+                Ctl(Of Button)("cmdPTypeAdd").PerformClick()
+            End Using
+            AssertBoxes("wirklich löschen", "speichern?", "erfolgreich gespeichert", "speichern?", "Fehler beim Speichern")
+            Assert.That(kept, [Is].EqualTo("Krad,PKW"))
+            Assert.That(Rows("SELECT BEZ FROM T_FM_PARKPLATZTYP ORDER BY BEZ"), [Is].EqualTo("Carport;PKW"))
+        Finally
+            Query("ALTER TABLE T_FM_PARKPLATZTYP DROP CONSTRAINT NoKrad")
+        End Try
+    End Sub
+
     Private Shared Sub SetText(owner As Control, ParamArray nameValues As String())
         For i As Integer = 0 To nameValues.Length - 1 Step 2
             Field(Of TextBox)(owner, nameValues(i)).Text = nameValues(i + 1)
