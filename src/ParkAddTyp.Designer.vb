@@ -89,6 +89,7 @@ Partial Class ParkAddTyp
         Me.dgAbt.AllowUserToDeleteRows = False
         Me.dgAbt.AllowUserToResizeRows = False
         DataGridViewCellStyle1.BackColor = System.Drawing.Color.Cornsilk
+        Me.dgAbt.AlternatingRowsDefaultCellStyle = DataGridViewCellStyle1
         Me.dgAbt.BackgroundColor = System.Drawing.Color.White
         Me.dgAbt.BorderStyle = System.Windows.Forms.BorderStyle.None
         DataGridViewCellStyle2.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
@@ -98,6 +99,7 @@ Partial Class ParkAddTyp
         DataGridViewCellStyle2.SelectionBackColor = System.Drawing.Color.FromArgb(CType(CType(252, Byte), Integer), CType(CType(185, Byte), Integer), CType(CType(151, Byte), Integer))
         DataGridViewCellStyle2.SelectionForeColor = System.Drawing.SystemColors.ControlText
         DataGridViewCellStyle2.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
+        Me.dgAbt.ColumnHeadersDefaultCellStyle = DataGridViewCellStyle2
         Me.dgAbt.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.dgAbt.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.colID, Me.colTyp, Me.colLiegid, Me.colDelete})
         Me.TableLayoutPanel1.SetColumnSpan(Me.dgAbt, 3)
@@ -108,6 +110,7 @@ Partial Class ParkAddTyp
         DataGridViewCellStyle3.SelectionBackColor = System.Drawing.Color.Khaki
         DataGridViewCellStyle3.SelectionForeColor = System.Drawing.SystemColors.ControlText
         DataGridViewCellStyle3.WrapMode = System.Windows.Forms.DataGridViewTriState.[False]
+        Me.dgAbt.DefaultCellStyle = DataGridViewCellStyle3
         Me.dgAbt.Dock = System.Windows.Forms.DockStyle.Fill
         Me.dgAbt.EnableHeadersVisualStyles = False
         Me.hlp.SetHelpKeyword(Me.dgAbt, "ms-its:hilfesystem.chm::/Parkplatzmanagement.chm::/Parkplatzmanagement.htm#ParkT" &

@@ -128,6 +128,7 @@ Partial Class ucAbtEdit
         Me.dgAbt.AllowUserToOrderColumns = True
         Me.dgAbt.AllowUserToResizeRows = False
         DataGridViewCellStyle13.BackColor = System.Drawing.Color.FromArgb(CType(CType(253, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(223, Byte), Integer))
+        Me.dgAbt.AlternatingRowsDefaultCellStyle = DataGridViewCellStyle13
         Me.dgAbt.BorderStyle = System.Windows.Forms.BorderStyle.None
         DataGridViewCellStyle14.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
         DataGridViewCellStyle14.BackColor = System.Drawing.Color.FromArgb(CType(CType(252, Byte), Integer), CType(CType(185, Byte), Integer), CType(CType(151, Byte), Integer))
@@ -136,6 +137,7 @@ Partial Class ucAbtEdit
         DataGridViewCellStyle14.SelectionBackColor = System.Drawing.SystemColors.Highlight
         DataGridViewCellStyle14.SelectionForeColor = System.Drawing.SystemColors.HighlightText
         DataGridViewCellStyle14.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
+        Me.dgAbt.ColumnHeadersDefaultCellStyle = DataGridViewCellStyle14
         Me.dgAbt.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.dgAbt.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.colID, Me.colName, Me.colKopf, Me.colStockwerk, Me.colDirektion, Me.colDSTNRK, Me.colDSTNRZK, Me.colFill})
         DataGridViewCellStyle12.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
@@ -145,6 +147,7 @@ Partial Class ucAbtEdit
         DataGridViewCellStyle12.SelectionBackColor = System.Drawing.Color.Khaki
         DataGridViewCellStyle12.SelectionForeColor = System.Drawing.SystemColors.ControlText
         DataGridViewCellStyle12.WrapMode = System.Windows.Forms.DataGridViewTriState.[False]
+        Me.dgAbt.DefaultCellStyle = DataGridViewCellStyle12
         Me.dgAbt.Dock = System.Windows.Forms.DockStyle.Fill
         Me.dgAbt.EnableHeadersVisualStyles = False
         Me.hlp.SetHelpKeyword(Me.dgAbt, "parkabtedit")

@@ -262,6 +262,8 @@ Public Class ucAbtEdit
         txtStockwerk.BackColor = System.Drawing.SystemColors.Window
         txtStockwerk.ReadOnly = False
 
+        txtDirektion.Text = String.Empty
+
         lstNRK.Items.Clear()
         lstNRZK.Items.Clear()
 
