@@ -47,10 +47,9 @@ Partial Public Class ParkMain
             ' The current user is stored as both creator and last changer. Both timestamps come
             ' from the database server's GetDate(), not the client clock.
             sqlStr += SqlText(row("per_dvernr")) & "'," & m_UID & ",GetDate()," & m_UID & ",GetDate())"
-            ISH.BLL.FMParkplatzLayer.ExecuteStatement(m_datasource, "", "", sqlStr)
-            ' The highest ID is read right after the insert. The fee rows below are tied to the
-            ' new survey record through this value.
-            sqlStr = "select max(id) as maxid from t_fm_parkplatzerhebung"
+            ' The ID of the row just inserted is read in the same batch, so the fee rows below are
+            ' tied to this survey record even while other users insert records.
+            sqlStr += "; select scope_identity() as maxid"
             Dim tableMax As DataTable = ISH.BLL.FMParkplatzLayer.SelectStatement(m_datasource, "", "", sqlStr)
             Dim maxID As Integer = CInt(tableMax.Rows(0)("maxid"))
 

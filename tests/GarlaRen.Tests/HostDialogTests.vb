@@ -86,6 +86,32 @@ Public Class HostDialogTests
     End Sub
 
     <Test>
+    Public Sub Import_FeeLinesStayWithTheirSurveyWhileAnotherUserAddsOne()
+        ' The import's insert takes a second here; meanwhile another user adds a survey.
+        Query("CREATE FUNCTION slow_insert() RETURNS trigger LANGUAGE plpgsql AS 'BEGIN PERFORM pg_sleep(1); RETURN NEW; END';" &
+              "CREATE TRIGGER slow_insert BEFORE INSERT ON T_FM_PARKPLATZERHEBUNG FOR EACH ROW WHEN (NEW.ANMERKUNG = 'Import') EXECUTE FUNCTION slow_insert()")
+        Dim other As New Threading.Thread(Sub()
+                                              Dim ds As New ISH.XMLStructure.ISHDataSource(ISH.XMLStructure.ISHDataSource.ConnectionStringFromSetting())
+                                              Dim until As Date = Now.AddSeconds(10)
+                                              Do While CInt(ds.RunQuery("SELECT last_value FROM T_FM_PARKPLATZERHEBUNG_ID_SEQ").Rows(0)(0)) < 3 AndAlso Now < until
+                                                  Threading.Thread.Sleep(10)
+                                              Loop
+                                              ds.RunQuery("INSERT INTO T_FM_PARKPLATZERHEBUNG (LIEGID, ANMERKUNG) VALUES ('100002', 'anderer Nutzer')")
+                                          End Sub)
+        Try
+            Start()
+            other.Start()
+            AnswerBoxes(DialogResult.OK)
+            Ctl(Of Button)("cmdImport").PerformClick()
+            other.Join()
+        Finally
+            Query("DROP FUNCTION slow_insert() CASCADE")
+        End Try
+        Assert.That(Query("SELECT ID FROM T_FM_PARKPLATZERHEBUNG WHERE ANMERKUNG = 'anderer Nutzer'").Rows(0)(0), [Is].EqualTo(4))
+        Assert.That(Rows(Query(Fees)), [Is].EqualTo("3/100001/001/1/0/Import/Eva/Berger/1003/01/1/4/30.00/Hof;3/100001/001/1/0/Import/Eva/Berger/1003/01/3/1/55.50/Garage"))
+    End Sub
+
+    <Test>
     Public Sub Import_QuotesDescriptionOnlySlotsAndDecimalComma()
         Query("TRUNCATE Z_PARKPLATZ; INSERT INTO Z_PARKPLATZ (liegid, objekt_id, bw_id, Anmerkung, per_fname, per_pnr, kosten_beschr5, kosten6) " &
               "VALUES ('100002', '001', 2, 'O''Neil', 'O''Neil', '', 'nur Text', 12.5)")
