@@ -146,7 +146,9 @@ Partial Public Class ParkMain
                                 ' to the same PNum, which makes the space shared.
                                 Move2Park(m_datasource, SourceRow.RowId, DestinationRow.PNum, m_UID)
                             Else
-                                Copy2Park(m_datasource, SourceRow.RowId, DestinationRow.PNum, m_UID)
+                                If Not Copy2Park(m_datasource, SourceRow.RowId, DestinationRow.PNum, m_UID) Then
+                                    Throw New InvalidOperationException("Fehler beim Zuweisen des Nutzers!")
+                                End If
                                 ParkMakeFree(m_datasource, SourceRow.RowId, m_UID)
                             End If
                         End If
@@ -170,7 +172,10 @@ Partial Public Class ParkMain
                                 If SourceRow.PNum = 0 Then
                                     Move2Park(m_datasource, SourceRow.RowId, DestinationRow.PNum, m_UID)
                                 Else
-                                    Copy2Park(m_datasource, SourceRow.RowId, DestinationRow.PNum, m_UID)
+                                    ' The old space is freed only after the copy succeeded.
+                                    If Not Copy2Park(m_datasource, SourceRow.RowId, DestinationRow.PNum, m_UID) Then
+                                        Throw New InvalidOperationException("Fehler beim Zuweisen des Nutzers!")
+                                    End If
                                     ParkMakeFree(m_datasource, SourceRow.RowId, m_UID)
                                 End If
                             End If

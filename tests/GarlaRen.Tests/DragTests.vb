@@ -82,6 +82,15 @@ Public Class DragTests
     End Sub
 
     <Test>
+    Public Sub PersonWhoseRowAnotherUserRemovedIsNotReportedAsAssigned()
+        Open()
+        Query("DELETE FROM T_FM_PARKPLATZ WHERE PNR = '1003'")
+        AnswerBoxes(DialogResult.OK)
+        Drag(Person("Berger, Eva"), DragDropEffects.Link, 2)
+        Assert.That(Boxes.Single(), Does.Contain("Fehler beim Zuweisen des Nutzers!"))
+    End Sub
+
+    <Test>
     Public Sub CtrlCreatesNewSpaceAndAltSharesOne()
         Open()
         Assert.That(Drag(Person("Schmid, Lisa"), DragDropEffects.Link, 1, 8), [Is].EqualTo("Es wird ein neuer Parkplatz mit dem Nutzer Schmid, Lisa angelegt."))
