@@ -458,7 +458,7 @@ Partial Public Class ParkMain
 
     ''' <summary>
     ''' Writes every Modified row: user fields by ROW_ID and the label by PNUM and VERSION_ID.
-    ''' Exceptions are swallowed. Rows written before a failure stay Modified, and the buttons stay
+    ''' An error is shown. Rows written before a failure stay Modified, and the buttons stay
     ''' enabled.
     ''' </summary>
     Private Sub cmdSaveParkGridChanges_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSaveParkGridChanges.Click
@@ -492,6 +492,7 @@ Partial Public Class ParkMain
                 FillUAbtFilter()
             End If
         Catch ex As Exception
+            ISH.LogHandler.ShowError(GetType(ParkMain), "Fehler beim Speichern der Änderungen!", ex)
         End Try
         m_EnableEvents = True
     End Sub

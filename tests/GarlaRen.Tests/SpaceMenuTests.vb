@@ -60,6 +60,17 @@ Public Class SpaceMenuTests
     End Sub
 
     <Test>
+    Public Sub SaveRefusedByTheDatabaseIsShown()
+        Open()
+        Dim save As Button = Ctl(Of Button)("cmdSaveParkGridChanges")
+        Edit(Cell("PNUM", 3, "colKZ"), "LL-123-ABCDEFGHIJKLMNOP") ' longer than the 20 characters the database takes
+        AnswerBoxes(DialogResult.OK)
+        save.PerformClick()
+        Assert.That(Boxes.Single(), Does.Contain("Fehler beim Speichern"))
+        Assert.That(save.Enabled, [Is].True)
+    End Sub
+
+    <Test>
     Public Sub LeavingWithUnsavedChangesAsksToSave()
         Open(True)
         Dim abt As ComboBox = Ctl(Of ComboBox)("cmbAbteilung")
