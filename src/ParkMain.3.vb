@@ -257,6 +257,7 @@ Partial Public Class ParkMain
                 dgParkplatz.DataSource = Nothing
             End If
         Catch ex As Exception
+            LogHandler.ShowError(GetType(ParkMain), "Fehler beim Laden der Abteilung " & vbCrLf & ex.Message, ex)
         End Try
 
         m_EnableEvents = True

@@ -123,6 +123,19 @@ Public Class MainViewTests
     End Sub
 
     <Test>
+    Public Sub ChoosingADepartmentWhoseSpacesCannotBeReadShowsTheError()
+        Start()
+        Query("ALTER TABLE T_FM_PARKPLATZ_STAMM RENAME COLUMN BEZ TO BEZ_ALT")
+        Try
+            AnswerBoxes(DialogResult.OK)
+            ChooseDepartment(1)
+        Finally
+            Query("ALTER TABLE T_FM_PARKPLATZ_STAMM RENAME COLUMN BEZ_ALT TO BEZ")
+        End Try
+        Assert.That(Boxes.Single(), Does.Contain("Fehler beim Laden der Abteilung"))
+    End Sub
+
+    <Test>
     Public Sub PersonListFiltersBySubDepartmentAndAssignment()
         Query("UPDATE T_FM_PARKPLATZ SET UABTEILUNG = 'Buch''s' WHERE PNR = '1002'")
         Start()
