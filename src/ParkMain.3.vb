@@ -578,8 +578,8 @@ Partial Public Class ParkMain
         Try
             If e.Effect = DragDropEffects.Copy Then
                 Dim dr As DataRow = CType(e.Data.GetData(GetType(DataRow)), DataRow)
-                ' PNR_DV must hold at least two ";"-separated parts. With fewer, the exception is
-                ' swallowed and no user is added.
+                ' PNR_DV must hold at least two ";"-separated parts. With fewer, an error is shown
+                ' and no user is added.
                 Dim s() As String = dr("PNR_DV").ToString.Split(";")
                 FMParkplatzLayer.AddParkUser(m_datasource, VersionID, AbtID, s(0), s(1), dr("FMS_FNAM"), dr("FMS_VNAM"), dr("IDENT"), dr("DSTNRK"), dr("DSTNRZK"), Me.m_LiegId, m_UID)
                 ' Both grids are reloaded so the new user shows up in the space list and in the
@@ -589,7 +589,7 @@ Partial Public Class ParkMain
                 m_MitTip.Dispose()
             End If
         Catch ex As Exception
-            'ignore
+            LogHandler.ShowError(GetType(ParkMain), "Fehler beim Hinzufügen des Nutzers " & vbCrLf & ex.Message, ex)
         End Try
     End Sub
 #End Region

@@ -58,6 +58,21 @@ Public Class DragTests
     End Sub
 
     <Test>
+    Public Sub UserModeDragRefusedByTheDatabaseIsShown()
+        Open()
+        Ctl(Of ToolStripButton)("tsbNutzerEdit").PerformClick()
+        Query("ALTER TABLE T_FM_PARKPLATZ RENAME COLUMN CRUID TO CRUID_ALT")
+        Try
+            AnswerBoxes(DialogResult.OK)
+            Drag(Person("Gruber, Franz"), DragDropEffects.Copy)
+        Finally
+            Query("ALTER TABLE T_FM_PARKPLATZ RENAME COLUMN CRUID_ALT TO CRUID")
+        End Try
+        Assert.That(Boxes.Single(), Does.Contain("Fehler beim Hinzufügen des Nutzers"))
+        Assert.That(Users(), Does.Not.Contain("Gruber, Franz"))
+    End Sub
+
+    <Test>
     Public Sub DragRefusedWhileThePropertyHasNoParkingTypes()
         Open()
         Query("UPDATE T_FM_PARKPLATZTYP SET RKV_ID = '999999'")
