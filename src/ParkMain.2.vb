@@ -149,12 +149,13 @@ Partial Public Class ParkMain
             cmbAbteilung.Enabled = False
             cmdVersion.Enabled = False
         Else
-            cmbVersion.Enabled = True
-            cmdPTypeAdd.Enabled = True
-            cmd_AbtAdd.Enabled = True
+            ' Controls bound to rights get back what FillVersCombo, ApplyRights and CheckRights set.
+            cmbVersion.Enabled = m_SecPolicyPlan.AllowRead
+            cmdPTypeAdd.Enabled = AllowWrite
+            cmd_AbtAdd.Enabled = m_SecPolicy.GroupLevel <= 200
             cmdRefreshAbtList.Enabled = True
             cmbAbteilung.Enabled = True
-            cmdVersion.Enabled = True
+            cmdVersion.Enabled = m_SecPolicyVers.AllowWrite Or m_SecPolicyPlan.AllowWrite
         End If
 
     End Sub
