@@ -134,6 +134,8 @@ Partial Public Class ParkMain
             End If
 
         Catch ex As Exception
+            m_LiegId = String.Empty
+            m_ObjIds = String.Empty
             ShowScreen(ErrScreenEnum.NoKeys)
             Return False
         End Try
@@ -197,7 +199,7 @@ Partial Public Class ParkMain
             End If
 
         Catch exc As Exception
-
+            ISH.LogHandler.ShowError(GetType(ParkMain), "Fehler beim Laden der Daten " & vbCrLf & exc.Message, exc)
         End Try
     End Sub
 
@@ -301,10 +303,11 @@ Partial Public Class ParkMain
             End If
 
         Catch exc As Exception
-            ' A fill error is reported only while a parking space is selected; otherwise it is
-            ' silently dropped.
+            ' A fill error is reported, with the selected parking space's RKV id when there is one.
             If Not m_SelectedParkplatz Is Nothing Then
                 MsgBox("Fehler beim füllem der Abteilungsliste!  RKVIDs: " & m_SelectedParkplatz.RKVId & " Fehlertext: " & exc.ToString, MsgBoxStyle.Critical, "")
+            Else
+                MsgBox("Fehler beim füllem der Abteilungsliste!  Fehlertext: " & exc.ToString, MsgBoxStyle.Critical, "")
             End If
         End Try
     End Sub
@@ -431,6 +434,7 @@ Partial Public Class ParkMain
 
             ' Closes the connection that the failed fill may have left open.
             If Not m_datasource Is Nothing Then m_datasource.CloseConnection()
+            ISH.LogHandler.ShowError(GetType(ParkMain), "Fehler beim Laden der Unterabteilungen " & vbCrLf & exc.Message, exc)
 
         End Try
 

@@ -249,7 +249,7 @@ Partial Public Class ParkMain
                     cmbVersion.Visible = True
                     panMain.Top = panTop.Height + 2
                     panMain.Width = Width
-                    panMain.Height = Height - +panTop.Height + 2
+                    panMain.Height = Height - panTop.Height - 2
 
                 Case ErrScreenEnum.NoDataSource
                     lblNoDataSource.Visible = True
