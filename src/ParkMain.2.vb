@@ -134,6 +134,8 @@ Partial Public Class ParkMain
             End If
 
         Catch ex As Exception
+            m_LiegId = String.Empty
+            m_ObjIds = String.Empty
             ShowScreen(ErrScreenEnum.NoKeys)
             Return False
         End Try
@@ -149,12 +151,13 @@ Partial Public Class ParkMain
             cmbAbteilung.Enabled = False
             cmdVersion.Enabled = False
         Else
-            cmbVersion.Enabled = True
-            cmdPTypeAdd.Enabled = True
-            cmd_AbtAdd.Enabled = True
+            ' Controls bound to rights get back what FillVersCombo, ApplyRights and CheckRights set.
+            cmbVersion.Enabled = m_SecPolicyPlan.AllowRead
+            cmdPTypeAdd.Enabled = AllowWrite
+            cmd_AbtAdd.Enabled = m_SecPolicy.GroupLevel <= 200
             cmdRefreshAbtList.Enabled = True
             cmbAbteilung.Enabled = True
-            cmdVersion.Enabled = True
+            cmdVersion.Enabled = m_SecPolicyVers.AllowWrite Or m_SecPolicyPlan.AllowWrite
         End If
 
     End Sub
@@ -196,7 +199,7 @@ Partial Public Class ParkMain
             End If
 
         Catch exc As Exception
-
+            ISH.LogHandler.ShowError(GetType(ParkMain), "Fehler beim Laden der Daten " & vbCrLf & exc.Message, exc)
         End Try
     End Sub
 
@@ -300,10 +303,11 @@ Partial Public Class ParkMain
             End If
 
         Catch exc As Exception
-            ' A fill error is reported only while a parking space is selected; otherwise it is
-            ' silently dropped.
+            ' A fill error is reported, with the selected parking space's RKV id when there is one.
             If Not m_SelectedParkplatz Is Nothing Then
                 MsgBox("Fehler beim füllem der Abteilungsliste!  RKVIDs: " & m_SelectedParkplatz.RKVId & " Fehlertext: " & exc.ToString, MsgBoxStyle.Critical, "")
+            Else
+                MsgBox("Fehler beim füllem der Abteilungsliste!  Fehlertext: " & exc.ToString, MsgBoxStyle.Critical, "")
             End If
         End Try
     End Sub
@@ -430,6 +434,7 @@ Partial Public Class ParkMain
 
             ' Closes the connection that the failed fill may have left open.
             If Not m_datasource Is Nothing Then m_datasource.CloseConnection()
+            ISH.LogHandler.ShowError(GetType(ParkMain), "Fehler beim Laden der Unterabteilungen " & vbCrLf & exc.Message, exc)
 
         End Try
 

@@ -146,7 +146,9 @@ Partial Public Class ParkMain
                                 ' to the same PNum, which makes the space shared.
                                 Move2Park(m_datasource, SourceRow.RowId, DestinationRow.PNum, m_UID)
                             Else
-                                Copy2Park(m_datasource, SourceRow.RowId, DestinationRow.PNum, m_UID)
+                                If Not Copy2Park(m_datasource, SourceRow.RowId, DestinationRow.PNum, m_UID) Then
+                                    Throw New InvalidOperationException("Fehler beim Zuweisen des Nutzers!")
+                                End If
                                 ParkMakeFree(m_datasource, SourceRow.RowId, m_UID)
                             End If
                         End If
@@ -170,7 +172,10 @@ Partial Public Class ParkMain
                                 If SourceRow.PNum = 0 Then
                                     Move2Park(m_datasource, SourceRow.RowId, DestinationRow.PNum, m_UID)
                                 Else
-                                    Copy2Park(m_datasource, SourceRow.RowId, DestinationRow.PNum, m_UID)
+                                    ' The old space is freed only after the copy succeeded.
+                                    If Not Copy2Park(m_datasource, SourceRow.RowId, DestinationRow.PNum, m_UID) Then
+                                        Throw New InvalidOperationException("Fehler beim Zuweisen des Nutzers!")
+                                    End If
                                     ParkMakeFree(m_datasource, SourceRow.RowId, m_UID)
                                 End If
                             End If
@@ -453,7 +458,7 @@ Partial Public Class ParkMain
 
     ''' <summary>
     ''' Writes every Modified row: user fields by ROW_ID and the label by PNUM and VERSION_ID.
-    ''' Exceptions are swallowed. Rows written before a failure stay Modified, and the buttons stay
+    ''' An error is shown. Rows written before a failure stay Modified, and the buttons stay
     ''' enabled.
     ''' </summary>
     Private Sub cmdSaveParkGridChanges_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSaveParkGridChanges.Click
@@ -487,6 +492,7 @@ Partial Public Class ParkMain
                 FillUAbtFilter()
             End If
         Catch ex As Exception
+            ISH.LogHandler.ShowError(GetType(ParkMain), "Fehler beim Speichern der Änderungen!", ex)
         End Try
         m_EnableEvents = True
     End Sub

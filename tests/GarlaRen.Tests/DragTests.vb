@@ -58,6 +58,21 @@ Public Class DragTests
     End Sub
 
     <Test>
+    Public Sub UserModeDragRefusedByTheDatabaseIsShown()
+        Open()
+        Ctl(Of ToolStripButton)("tsbNutzerEdit").PerformClick()
+        Query("ALTER TABLE T_FM_PARKPLATZ RENAME COLUMN CRUID TO CRUID_ALT")
+        Try
+            AnswerBoxes(DialogResult.OK)
+            Drag(Person("Gruber, Franz"), DragDropEffects.Copy)
+        Finally
+            Query("ALTER TABLE T_FM_PARKPLATZ RENAME COLUMN CRUID_ALT TO CRUID")
+        End Try
+        Assert.That(Boxes.Single(), Does.Contain("Fehler beim Hinzufügen des Nutzers"))
+        Assert.That(Users(), Does.Not.Contain("Gruber, Franz"))
+    End Sub
+
+    <Test>
     Public Sub DragRefusedWhileThePropertyHasNoParkingTypes()
         Open()
         Query("UPDATE T_FM_PARKPLATZTYP SET RKV_ID = '999999'")
@@ -79,6 +94,15 @@ Public Class DragTests
             "Ehemaliger Nutzer (Schmid, Lisa) wird auf Parkplatz 0 verschoben."))
         Assert.That(Users(), [Is].EqualTo("0:Schmid, Lisa|1:Huber, Karl|1:Maier, Anna|2:Berger, Eva|3:*** FREI ***"))
         Assert.That(Space(2)("IDENT"), [Is].EqualTo("Berger, Eva"))
+    End Sub
+
+    <Test>
+    Public Sub PersonWhoseRowAnotherUserRemovedIsNotReportedAsAssigned()
+        Open()
+        Query("DELETE FROM T_FM_PARKPLATZ WHERE PNR = '1003'")
+        AnswerBoxes(DialogResult.OK)
+        Drag(Person("Berger, Eva"), DragDropEffects.Link, 2)
+        Assert.That(Boxes.Single(), Does.Contain("Fehler beim Zuweisen des Nutzers!"))
     End Sub
 
     <Test>
