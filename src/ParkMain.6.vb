@@ -49,7 +49,7 @@ Partial Public Class ParkMain
             sqlStr += SqlText(row("per_dvernr")) & "'," & m_UID & ",GetDate()," & m_UID & ",GetDate())"
             ' The ID of the row just inserted is read in the same batch, so the fee rows below are
             ' tied to this survey record even while other users insert records.
-            sqlStr += "; select scope_identity() as maxid"
+            sqlStr += "; select @@identity as maxid"
             Dim tableMax As DataTable = ISH.BLL.FMParkplatzLayer.SelectStatement(m_datasource, "", "", sqlStr)
             Dim maxID As Integer = CInt(tableMax.Rows(0)("maxid"))
 
