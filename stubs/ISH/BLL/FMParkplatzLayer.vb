@@ -406,10 +406,6 @@ Namespace ISH.BLL
                 "anm", Txt(anmerkung), "u", uid, "id", bogenId)
         End Sub
 
-        Public Shared Function GetMaxIDParkplatzerhebung(ds As ISHDataSource) As Integer
-            Return CInt(ds.RunQuery("SELECT coalesce(max(ID), 0) FROM T_FM_PARKPLATZERHEBUNG").Rows(0)(0))
-        End Function
-
         Public Shared Sub InsertParkplatzbogenDatatable(ds As ISHDataSource, erhebungsId As Integer, qid As Object, anzahl As Object, kosten As Object, beschreibung As Object, uid As Integer)
             Run(ds, "INSERT INTO T_FM_PARKPLATZERHEBUNG_VERGEBUEHRUNGEN (ERHEBUNGSID, QID, ANZAHL, KOSTEN, BESCHREIBUNG, CRUID, CRDAT, CHUID, CHDAT) " &
                 "VALUES (@e, NULLIF(@q, 0), @n, @k, @b, @u, localtimestamp, @u, localtimestamp)",
