@@ -173,7 +173,7 @@ Public Class BogenEdit
         End Try
     End Sub
 
-    Private Sub dgOBJ_MouseClick(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles dgQualitaeten.MouseClick
+    Private Sub dgQualitaeten_MouseClick(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles dgQualitaeten.MouseClick
 
         Dim hti As System.Windows.Forms.DataGridView.HitTestInfo
         Try
@@ -420,7 +420,7 @@ Public Class BogenEdit
         e.ThrowException = False
     End Sub
 
-    Private Sub cellvalidating(sender As Object, e As System.Windows.Forms.DataGridViewCellValidatingEventArgs) Handles dgQualitaeten.CellValidating
+    Private Sub dgQualitaeten_CellValidating(sender As Object, e As System.Windows.Forms.DataGridViewCellValidatingEventArgs) Handles dgQualitaeten.CellValidating
 
         Try
             Select Case dgQualitaeten.Columns(e.ColumnIndex).Name

@@ -64,7 +64,7 @@ Partial Public Class ParkMain
 
     End Sub
 
-    Private Sub cmsParkplatzDel_Click(sender As System.Object, e As System.EventArgs) Handles cmsParkMainUserDel.Click
+    Private Sub cmsParkMainUserDel_Click(sender As System.Object, e As System.EventArgs) Handles cmsParkMainUserDel.Click
         If MsgBox("Wollen Sie die Parkplatzuweisung wirklich l" & ChrW(246) & "schen?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "Nutzerzuweisung l" & ChrW(246) & "schen...") = MsgBoxResult.Yes Then
             Dim drPark As FMParkplatzLayer.FM_ParkRow = cmsParkMainUserDel.Tag
             ' A shared space still has other users, so only this user's row is moved away.

@@ -266,7 +266,7 @@ Partial Public Class ParkMain
     ''' Right-click only. In parking mode (tsbParkAttach) the parking menu opens. Otherwise the
     ''' department or multi-edit menu opens.
     ''' </summary>
-    Private Sub dgParkplatz_Click(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgParkplatz.MouseClick
+    Private Sub dgParkplatz_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgParkplatz.MouseClick
         If e.Button = MouseButtons.Right Then
             If tsbParkAttach.Checked = True Then
                 Dim hti As DataGridView.HitTestInfo = dgParkplatz.HitTest(e.X, e.Y)

@@ -405,7 +405,7 @@ Partial Public Class ParkMain
 
     End Sub
 
-    Private Sub dgPersList_CellFormatting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles dgParkUser.CellFormatting
+    Private Sub dgParkUser_CellFormatting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles dgParkUser.CellFormatting
 
 
     End Sub

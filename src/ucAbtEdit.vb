@@ -32,7 +32,7 @@ Public Class ucAbtEdit
         m_ParentSplitter.Panel1Collapsed = True
     End Sub
 
-    Private Sub ucRaumZuw_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ucAbtEdit_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         dgAbt.AutoGenerateColumns = False
 
         FillAbtList()

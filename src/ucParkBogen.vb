@@ -31,7 +31,7 @@ Public Class ucParkBogen
     ''' <summary>
     ''' Only the designer columns are shown. The filter combos are filled before the list.
     ''' </summary>
-    Private Sub ucParkboge_pageload(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub ucParkBogen_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         dgLIG.AutoGenerateColumns = False
         Me.dgOBJ.AutoGenerateColumns = False
 
@@ -369,7 +369,7 @@ Public Class ucParkBogen
         End If
     End Sub
 
-    Private Sub chkWIEin_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkFilWIEin.CheckedChanged
+    Private Sub chkFilWIEin_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkFilWIEin.CheckedChanged
         Call ColorChange(sender)
     End Sub
 
@@ -381,7 +381,7 @@ Public Class ucParkBogen
         Call ColorChange(sender)
     End Sub
 
-    Private Sub chkFilGrstNr_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkParkAnz.CheckStateChanged
+    Private Sub chkParkAnz_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkParkAnz.CheckStateChanged
         Call ColorChange(sender)
     End Sub
 
