@@ -189,11 +189,11 @@ Public Class BogenEdit
             If col >= 0 AndAlso row >= 0 AndAlso dgQualitaeten.Columns(col).Name = colDel.Name AndAlso m_SecPolicy.AllowWrite Then
                 result = MsgBox("Wollen Sie den Datensatz wirklich löschen?", MsgBoxStyle.YesNo + MsgBoxStyle.Question)
                 If result = MsgBoxResult.Yes Then
-                    Dim rowIdx As DataGridViewRow = dgQualitaeten.Rows(row)
+                    Dim gridRow As DataGridViewRow = dgQualitaeten.Rows(row)
                     ' On a bound grid, removing a row deletes its DataRow. A row loaded from the
                     ' database stays in the table as Deleted and is removed from the database on
                     ' save. A row added since the last save is dropped outright.
-                    dgQualitaeten.Rows.Remove(rowIdx)
+                    dgQualitaeten.Rows.Remove(gridRow)
                 End If
             End If
 

@@ -49,9 +49,9 @@ Partial Public Class ParkMain
             sqlStr += SqlText(row("per_dvernr")) & "'," & m_UID & ",GetDate()," & m_UID & ",GetDate())"
             ' The ID of the row just inserted is read in the same batch, so the fee rows below are
             ' tied to this survey record even while other users insert records.
-            sqlStr += "; select @@identity as maxid"
-            Dim tableMax As DataTable = ISH.BLL.FMParkplatzLayer.SelectStatement(m_datasource, "", "", sqlStr)
-            Dim maxID As Integer = CInt(tableMax.Rows(0)("maxid"))
+            sqlStr += "; select @@identity as newid"
+            Dim tableNewID As DataTable = ISH.BLL.FMParkplatzLayer.SelectStatement(m_datasource, "", "", sqlStr)
+            Dim newID As Integer = CInt(tableNewID.Rows(0)("newid"))
 
             ' Vergebührungen eintragen
             If Not row("anzahl") = 0 OrElse Not row("kosten") = 0 OrElse Not row("kosten_beschr").ToString = String.Empty Then
@@ -61,37 +61,37 @@ Partial Public Class ParkMain
                 sqlStr = "insert into t_fm_parkplatzerhebung_vergebuehrungen(erhebungsID,QID,anzahl,kosten,beschreibung,cruid,crdat,chuid,chdat) "
                 ' CStr uses the current culture, which may give a decimal comma. SQL needs a dot,
                 ' so 12,5 is written as 12.5.
-                sqlStr += " values(" & maxID & ",1," & row("anzahl") & "," & Replace(CStr(row("kosten")), ",", ".") & ",'" & SqlText(row("kosten_beschr")) & "'," & m_UID & ",GetDate()," & m_UID & ",GetDate())"
+                sqlStr += " values(" & newID & ",1," & row("anzahl") & "," & Replace(CStr(row("kosten")), ",", ".") & ",'" & SqlText(row("kosten_beschr")) & "'," & m_UID & ",GetDate()," & m_UID & ",GetDate())"
                 ISH.BLL.FMParkplatzLayer.ExecuteStatement(m_datasource, "", "", sqlStr)
             End If
 
             If Not row("anzahl2") = 0 OrElse Not row("kosten2") = 0 OrElse Not row("kosten_beschr2").ToString = String.Empty Then
                 sqlStr = "insert into t_fm_parkplatzerhebung_vergebuehrungen(erhebungsID,QID,anzahl,kosten,beschreibung,cruid,crdat,chuid,chdat) "
-                sqlStr += " values(" & maxID & ",2," & row("anzahl2") & "," & Replace(CStr(row("kosten2")), ",", ".") & ",'" & SqlText(row("kosten_beschr2")) & "'," & m_UID & ",GetDate()," & m_UID & ",GetDate())"
+                sqlStr += " values(" & newID & ",2," & row("anzahl2") & "," & Replace(CStr(row("kosten2")), ",", ".") & ",'" & SqlText(row("kosten_beschr2")) & "'," & m_UID & ",GetDate()," & m_UID & ",GetDate())"
                 ISH.BLL.FMParkplatzLayer.ExecuteStatement(m_datasource, "", "", sqlStr)
             End If
 
             If Not row("anzahl3") = 0 OrElse Not row("kosten3") = 0 OrElse Not row("kosten_beschr3").ToString = String.Empty Then
                 sqlStr = "insert into t_fm_parkplatzerhebung_vergebuehrungen(erhebungsID,QID,anzahl,kosten,beschreibung,cruid,crdat,chuid,chdat) "
-                sqlStr += " values(" & maxID & ",3," & row("anzahl3") & "," & Replace(CStr(row("kosten3")), ",", ".") & ",'" & SqlText(row("kosten_beschr3")) & "'," & m_UID & ",GetDate()," & m_UID & ",GetDate())"
+                sqlStr += " values(" & newID & ",3," & row("anzahl3") & "," & Replace(CStr(row("kosten3")), ",", ".") & ",'" & SqlText(row("kosten_beschr3")) & "'," & m_UID & ",GetDate()," & m_UID & ",GetDate())"
                 ISH.BLL.FMParkplatzLayer.ExecuteStatement(m_datasource, "", "", sqlStr)
             End If
 
             If Not row("anzahl4") = 0 OrElse Not row("kosten4") = 0 OrElse Not row("kosten_beschr4").ToString = String.Empty Then
                 sqlStr = "insert into t_fm_parkplatzerhebung_vergebuehrungen(erhebungsID,QID,anzahl,kosten,beschreibung,cruid,crdat,chuid,chdat) "
-                sqlStr += " values(" & maxID & ",4," & row("anzahl4") & "," & Replace(CStr(row("kosten4")), ",", ".") & ",'" & SqlText(row("kosten_beschr4")) & "'," & m_UID & ",GetDate()," & m_UID & ",GetDate())"
+                sqlStr += " values(" & newID & ",4," & row("anzahl4") & "," & Replace(CStr(row("kosten4")), ",", ".") & ",'" & SqlText(row("kosten_beschr4")) & "'," & m_UID & ",GetDate()," & m_UID & ",GetDate())"
                 ISH.BLL.FMParkplatzLayer.ExecuteStatement(m_datasource, "", "", sqlStr)
             End If
 
             If Not row("anzahl5") = 0 OrElse Not row("kosten5") = 0 OrElse Not row("kosten_beschr5").ToString = String.Empty Then
                 sqlStr = "insert into t_fm_parkplatzerhebung_vergebuehrungen(erhebungsID,QID,anzahl,kosten,beschreibung,cruid,crdat,chuid,chdat) "
-                sqlStr += " values(" & maxID & ",5," & row("anzahl5") & "," & Replace(CStr(row("kosten5")), ",", ".") & ",'" & SqlText(row("kosten_beschr5")) & "'," & m_UID & ",GetDate()," & m_UID & ",GetDate())"
+                sqlStr += " values(" & newID & ",5," & row("anzahl5") & "," & Replace(CStr(row("kosten5")), ",", ".") & ",'" & SqlText(row("kosten_beschr5")) & "'," & m_UID & ",GetDate()," & m_UID & ",GetDate())"
                 ISH.BLL.FMParkplatzLayer.ExecuteStatement(m_datasource, "", "", sqlStr)
             End If
 
             If Not row("anzahl6") = 0 OrElse Not row("kosten6") = 0 OrElse Not row("kosten_beschr6").ToString = String.Empty Then
                 sqlStr = "insert into t_fm_parkplatzerhebung_vergebuehrungen(erhebungsID,QID,anzahl,kosten,beschreibung,cruid,crdat,chuid,chdat) "
-                sqlStr += " values(" & maxID & ",6," & row("anzahl6") & "," & Replace(CStr(row("kosten6")), ",", ".") & ",'" & SqlText(row("kosten_beschr6")) & "'," & m_UID & ",GetDate()," & m_UID & ",GetDate())"
+                sqlStr += " values(" & newID & ",6," & row("anzahl6") & "," & Replace(CStr(row("kosten6")), ",", ".") & ",'" & SqlText(row("kosten_beschr6")) & "'," & m_UID & ",GetDate()," & m_UID & ",GetDate())"
                 ISH.BLL.FMParkplatzLayer.ExecuteStatement(m_datasource, "", "", sqlStr)
             End If
 

@@ -37,7 +37,7 @@ Partial Class ParkMain
     Friend WithEvents tsbNutzerEdit As System.Windows.Forms.ToolStripButton
     Friend WithEvents tsbParkAttach As System.Windows.Forms.ToolStripButton
     Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents cmdCancelParkGridCahnges As System.Windows.Forms.Button
+    Friend WithEvents cmdCancelParkGridChanges As System.Windows.Forms.Button
     Friend WithEvents imgButtons As System.Windows.Forms.ImageList
     Friend WithEvents cmdSaveParkGridChanges As System.Windows.Forms.Button
     Friend WithEvents mnuLabel2 As System.Windows.Forms.ToolStripMenuItem
@@ -104,7 +104,7 @@ Partial Class ParkMain
         Me.AbwBis = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.colPP_Fill = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.cmdSaveParkGridChanges = New System.Windows.Forms.Button()
-        Me.cmdCancelParkGridCahnges = New System.Windows.Forms.Button()
+        Me.cmdCancelParkGridChanges = New System.Windows.Forms.Button()
         Me.lblNoAbt = New System.Windows.Forms.Label()
         Me.lblNoDrawing = New System.Windows.Forms.Label()
         Me.lblNoKeyData = New System.Windows.Forms.Label()
@@ -281,7 +281,7 @@ Partial Class ParkMain
         '
         Me.panRight.Controls.Add(Me.dgParkplatz)
         Me.panRight.Controls.Add(Me.cmdSaveParkGridChanges)
-        Me.panRight.Controls.Add(Me.cmdCancelParkGridCahnges)
+        Me.panRight.Controls.Add(Me.cmdCancelParkGridChanges)
         Me.panRight.Controls.Add(Me.toolRaum)
         Me.panRight.Dock = System.Windows.Forms.DockStyle.Fill
         Me.panRight.Name = "panRight"
@@ -393,12 +393,12 @@ Partial Class ParkMain
         Me.cmdSaveParkGridChanges.Name = "cmdSaveParkGridChanges"
         Me.cmdSaveParkGridChanges.Size = New System.Drawing.Size(100, 24)
         Me.cmdSaveParkGridChanges.Text = "Speichern"
-        Me.cmdCancelParkGridCahnges.Anchor = CType(System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
-        Me.cmdCancelParkGridCahnges.Enabled = False
-        Me.cmdCancelParkGridCahnges.Location = New System.Drawing.Point(533, 494)
-        Me.cmdCancelParkGridCahnges.Name = "cmdCancelParkGridCahnges"
-        Me.cmdCancelParkGridCahnges.Size = New System.Drawing.Size(100, 24)
-        Me.cmdCancelParkGridCahnges.Text = "Verwerfen"
+        Me.cmdCancelParkGridChanges.Anchor = CType(System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
+        Me.cmdCancelParkGridChanges.Enabled = False
+        Me.cmdCancelParkGridChanges.Location = New System.Drawing.Point(533, 494)
+        Me.cmdCancelParkGridChanges.Name = "cmdCancelParkGridChanges"
+        Me.cmdCancelParkGridChanges.Size = New System.Drawing.Size(100, 24)
+        Me.cmdCancelParkGridChanges.Text = "Verwerfen"
         '
         'Labels of the error screens and of "no department"
         '

@@ -266,7 +266,7 @@ Partial Public Class ParkMain
 
         Next
         Me.cmdSaveParkGridChanges.Enabled = dgParkplatz.SelectedCells.Count > 0
-        Me.cmdCancelParkGridCahnges.Enabled = dgParkplatz.SelectedCells.Count > 0
+        Me.cmdCancelParkGridChanges.Enabled = dgParkplatz.SelectedCells.Count > 0
     End Sub
 
     Private Sub mnuTextBemerkung_DropDownItemClicked(sender As Object, e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles mnuTextBemerkung.DropDownItemClicked
@@ -281,7 +281,7 @@ Partial Public Class ParkMain
 
         Next
         Me.cmdSaveParkGridChanges.Enabled = dgParkplatz.SelectedCells.Count > 0
-        Me.cmdCancelParkGridCahnges.Enabled = dgParkplatz.SelectedCells.Count > 0
+        Me.cmdCancelParkGridChanges.Enabled = dgParkplatz.SelectedCells.Count > 0
     End Sub
 
     Private Sub cmdReports_Click(sender As Object, e As EventArgs)

@@ -412,7 +412,7 @@ Partial Public Class ParkMain
             If e.ColumnIndex > 0 OrElse Not colSelected.Visible Then
                 If dgParkplatz.Columns(e.ColumnIndex).Name <> colPP_Parktyp.Name Then
                     cmdSaveParkGridChanges.Enabled = True
-                    cmdCancelParkGridCahnges.Enabled = True
+                    cmdCancelParkGridChanges.Enabled = True
                 End If
             End If
         End If
@@ -487,7 +487,7 @@ Partial Public Class ParkMain
                 dt.AcceptChanges()
 
                 cmdSaveParkGridChanges.Enabled = False
-                cmdCancelParkGridCahnges.Enabled = False
+                cmdCancelParkGridChanges.Enabled = False
                 FillDGParkplatz(False)
                 FillUAbtFilter()
             End If
@@ -497,7 +497,7 @@ Partial Public Class ParkMain
         m_EnableEvents = True
     End Sub
 
-    Private Sub cmdCancelParkGridCahnges_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancelParkGridCahnges.Click
+    Private Sub cmdCancelParkGridChanges_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancelParkGridChanges.Click
         m_EnableEvents = False
         Dim dt As DataTable = Nothing
         If TypeOf dgParkplatz.DataSource Is DataView Then
@@ -512,7 +512,7 @@ Partial Public Class ParkMain
             dt.RejectChanges()
         End If
         cmdSaveParkGridChanges.Enabled = False
-        cmdCancelParkGridCahnges.Enabled = False
+        cmdCancelParkGridChanges.Enabled = False
         m_EnableEvents = True
     End Sub
 

@@ -34,7 +34,7 @@ Partial Public Class ParkMain
         End If
 
         If tsbParkAttach.Checked Then
-            Dim IDENT_OLD As String = String.Empty
+            Dim PNUM_OLD As String = String.Empty
             Dim meta As New Hashtable
             Dim NewDSH As ArrayList = New ArrayList
             Dim lastRow As DataRow = Nothing
@@ -48,7 +48,7 @@ Partial Public Class ParkMain
             ' to follow each other.
             For Each row As DataRow In dtMutterParkplatz.Rows
                 'If New Parkplatz then reset
-                If row("PNUM").ToString <> IDENT_OLD Then
+                If row("PNUM").ToString <> PNUM_OLD Then
                     i = 0
                 End If
                 ' Only the first row of a PNUM is added to meta and kept as lastRow; later rows of
@@ -80,7 +80,7 @@ Partial Public Class ParkMain
                     lastRow = row
 
                 End If
-                IDENT_OLD = row("PNUM").ToString
+                PNUM_OLD = row("PNUM").ToString
             Next
             ' Rows are removed only after the loop, because removing them while enumerating Rows
             ' would break the For Each.
@@ -179,7 +179,7 @@ Partial Public Class ParkMain
             MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Änderungen speichern...") = MsgBoxResult.Yes Then
                 Call cmdSaveParkGridChanges_Click(Nothing, Nothing)
             Else
-                Call cmdCancelParkGridCahnges_Click(Nothing, Nothing)
+                Call cmdCancelParkGridChanges_Click(Nothing, Nothing)
 
             End If
         End If
@@ -416,7 +416,7 @@ Partial Public Class ParkMain
 
             ' The editor is laid over splMain with the same bounds and anchors, so it resizes the
             ' way splMain does.
-            m_ucAbtListEdit = New ucAbtEdit(m_datasource, abtID, m_LiegId, splMain, m_UID)
+            m_ucAbtListEdit = New ucAbtEdit(m_datasource, AbtID, m_LiegId, splMain, m_UID)
             m_ucAbtListEdit.Location = splMain.Location
             m_ucAbtListEdit.Size = splMain.Size
             m_ucAbtListEdit.Anchor = AnchorStyles.Top Or AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right

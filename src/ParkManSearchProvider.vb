@@ -53,11 +53,11 @@ Public Class ParkManSearchProvider
 		Try
 			'Wenn keine Leseberechtigung, dann macht die die Suche keinen Sinn, da man eh nix zu Gesicht bekommt
 			'Deshalb gleich rausspringen.
-			Dim projectSecPoliciyLiegenschaft = LROOESecurityProvider.GetInheritedSecPolicy("Parkplatzmanagement")
+			Dim projectSecPolicyLiegenschaft = LROOESecurityProvider.GetInheritedSecPolicy("Parkplatzmanagement")
 
 			' Without read right on the whole module no row could be shown, so the search stops
 			' here with an empty result.
-			If Not projectSecPoliciyLiegenschaft.AllowRead Then
+			If Not projectSecPolicyLiegenschaft.AllowRead Then
 				MsgBox("Sie haben leider nicht die nötigen Rechte, um diese Suche auszuführen.", MsgBoxStyle.Information, "Suchen...")
 
 				Return New SearchResult
@@ -120,9 +120,9 @@ Public Class ParkManSearchProvider
 			For zeile As Int32 = dt.Rows.Count - 1 To 0 Step -1
 				' The first six characters of the RKV-Id are the property id, the same key used to
 				' join T_LIEGENSCHAFT.
-				Dim projectSecPoliciyLiegenschaft1 = LROOESecurityProvider.GetInheritedSecPolicyProjectDependend("Parkplatzmanagement", dt.Rows(zeile)("rkv_id").ToString.Substring(0, 6))
+				Dim projectSecPolicyLiegenschaft1 = LROOESecurityProvider.GetInheritedSecPolicyProjectDependend("Parkplatzmanagement", dt.Rows(zeile)("rkv_id").ToString.Substring(0, 6))
 
-				If Not projectSecPoliciyLiegenschaft1.AllowRead Then
+				If Not projectSecPolicyLiegenschaft1.AllowRead Then
 					' Rows are walked backwards so removing one does not shift the rows still to
 					' be checked.
 					dt.Rows.RemoveAt(zeile)

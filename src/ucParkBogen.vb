@@ -397,8 +397,8 @@ Public Class ucParkBogen
     ''' Ticked, meaning the condition is negated, shows light red. Unticked shows the light green
     ''' the designer sets.
     ''' </summary>
-    Private Sub ColorChange(ByVal tChekcBox As CheckBox)
-        tChekcBox.BackColor = IIf(tChekcBox.Checked, System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(192, Byte), Integer)), System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer)))
+    Private Sub ColorChange(ByVal tCheckBox As CheckBox)
+        tCheckBox.BackColor = IIf(tCheckBox.Checked, System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(192, Byte), Integer)), System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer)))
     End Sub
 
     ''' <summary>

@@ -53,7 +53,7 @@ Public Class SpaceMenuTests
         Ctl(Of ToolStripButton)("tsbNutzerEdit").PerformClick()
         Edit(Cell("IDENT", "Berger, Eva", "colPP_Bemerk"), "Dienstwagen")
         Edit(Cell("IDENT", "Berger, Eva", "colPP_UAbt"), "Einkauf")
-        Ctl(Of Button)("cmdCancelParkGridCahnges").PerformClick()
+        Ctl(Of Button)("cmdCancelParkGridChanges").PerformClick()
         Assert.That(Cell("IDENT", "Berger, Eva", "colPP_UAbt").Value, [Is].EqualTo("Personal"))
         Assert.That(Cell("IDENT", "Berger, Eva", "colPP_Bemerk").Value, [Is].EqualTo(DBNull.Value))
         Assert.That(save.Enabled, [Is].False)
