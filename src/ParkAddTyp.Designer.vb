@@ -28,7 +28,7 @@ Partial Class ParkAddTyp
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(ParkAddTyp))
         Me.TableLayoutPanel1 = New System.Windows.Forms.TableLayoutPanel()
         Me.Panel2 = New System.Windows.Forms.Panel()
-        Me.dgAbt = New ISH.ISH_DataGridView()
+        Me.dgTyp = New ISH.ISH_DataGridView()
         Me.colID = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.colTyp = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.colLiegid = New System.Windows.Forms.DataGridViewTextBoxColumn()
@@ -42,7 +42,7 @@ Partial Class ParkAddTyp
         Me.cmdHelp = New System.Windows.Forms.Button()
         Me.hlp = New ISH.BLL.ISHHelpProvider()
         Me.TableLayoutPanel1.SuspendLayout()
-        CType(Me.dgAbt, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.dgTyp, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.TableLayoutPanel2.SuspendLayout()
         Me.SuspendLayout()
         '
@@ -55,7 +55,7 @@ Partial Class ParkAddTyp
         Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 43.0!))
         Me.TableLayoutPanel1.Controls.Add(Me.cmdHelp, 2, 0)
         Me.TableLayoutPanel1.Controls.Add(Me.Panel2, 0, 3)
-        Me.TableLayoutPanel1.Controls.Add(Me.dgAbt, 0, 2)
+        Me.TableLayoutPanel1.Controls.Add(Me.dgTyp, 0, 2)
         Me.TableLayoutPanel1.Controls.Add(Me.Panel1, 0, 1)
         Me.TableLayoutPanel1.Controls.Add(Me.cmdAdd, 1, 0)
         Me.TableLayoutPanel1.Controls.Add(Me.cmbPTyp, 0, 0)
@@ -83,15 +83,15 @@ Partial Class ParkAddTyp
         Me.Panel2.Size = New System.Drawing.Size(471, 3)
         Me.Panel2.TabIndex = 137
         '
-        'dgAbt
+        'dgTyp
         '
-        Me.dgAbt.AllowUserToAddRows = False
-        Me.dgAbt.AllowUserToDeleteRows = False
-        Me.dgAbt.AllowUserToResizeRows = False
+        Me.dgTyp.AllowUserToAddRows = False
+        Me.dgTyp.AllowUserToDeleteRows = False
+        Me.dgTyp.AllowUserToResizeRows = False
         DataGridViewCellStyle1.BackColor = System.Drawing.Color.Cornsilk
-        Me.dgAbt.AlternatingRowsDefaultCellStyle = DataGridViewCellStyle1
-        Me.dgAbt.BackgroundColor = System.Drawing.Color.White
-        Me.dgAbt.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.dgTyp.AlternatingRowsDefaultCellStyle = DataGridViewCellStyle1
+        Me.dgTyp.BackgroundColor = System.Drawing.Color.White
+        Me.dgTyp.BorderStyle = System.Windows.Forms.BorderStyle.None
         DataGridViewCellStyle2.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
         DataGridViewCellStyle2.BackColor = System.Drawing.Color.FromArgb(CType(CType(252, Byte), Integer), CType(CType(185, Byte), Integer), CType(CType(151, Byte), Integer))
         DataGridViewCellStyle2.Font = New System.Drawing.Font("Arial", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -99,10 +99,10 @@ Partial Class ParkAddTyp
         DataGridViewCellStyle2.SelectionBackColor = System.Drawing.Color.FromArgb(CType(CType(252, Byte), Integer), CType(CType(185, Byte), Integer), CType(CType(151, Byte), Integer))
         DataGridViewCellStyle2.SelectionForeColor = System.Drawing.SystemColors.ControlText
         DataGridViewCellStyle2.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
-        Me.dgAbt.ColumnHeadersDefaultCellStyle = DataGridViewCellStyle2
-        Me.dgAbt.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
-        Me.dgAbt.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.colID, Me.colTyp, Me.colLiegid, Me.colDelete})
-        Me.TableLayoutPanel1.SetColumnSpan(Me.dgAbt, 3)
+        Me.dgTyp.ColumnHeadersDefaultCellStyle = DataGridViewCellStyle2
+        Me.dgTyp.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.dgTyp.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.colID, Me.colTyp, Me.colLiegid, Me.colDelete})
+        Me.TableLayoutPanel1.SetColumnSpan(Me.dgTyp, 3)
         DataGridViewCellStyle3.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
         DataGridViewCellStyle3.BackColor = System.Drawing.SystemColors.Window
         DataGridViewCellStyle3.Font = New System.Drawing.Font("Arial", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -110,22 +110,22 @@ Partial Class ParkAddTyp
         DataGridViewCellStyle3.SelectionBackColor = System.Drawing.Color.Khaki
         DataGridViewCellStyle3.SelectionForeColor = System.Drawing.SystemColors.ControlText
         DataGridViewCellStyle3.WrapMode = System.Windows.Forms.DataGridViewTriState.[False]
-        Me.dgAbt.DefaultCellStyle = DataGridViewCellStyle3
-        Me.dgAbt.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.dgAbt.EnableHeadersVisualStyles = False
-        Me.hlp.SetHelpKeyword(Me.dgAbt, "ms-its:hilfesystem.chm::/Parkplatzmanagement.chm::/Parkplatzmanagement.htm#ParkT" &
+        Me.dgTyp.DefaultCellStyle = DataGridViewCellStyle3
+        Me.dgTyp.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.dgTyp.EnableHeadersVisualStyles = False
+        Me.hlp.SetHelpKeyword(Me.dgTyp, "ms-its:hilfesystem.chm::/Parkplatzmanagement.chm::/Parkplatzmanagement.htm#ParkT" &
         "ypEdit")
-        Me.hlp.SetHelpNavigator(Me.dgAbt, System.Windows.Forms.HelpNavigator.Topic)
-        Me.dgAbt.Location = New System.Drawing.Point(0, 45)
-        Me.dgAbt.Margin = New System.Windows.Forms.Padding(0)
-        Me.dgAbt.MultiSelect = False
-        Me.dgAbt.Name = "dgAbt"
-        Me.dgAbt.RowHeadersWidth = 25
-        Me.dgAbt.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
-        Me.dgAbt.ShowEditingIcon = False
-        Me.hlp.SetShowHelp(Me.dgAbt, True)
-        Me.dgAbt.Size = New System.Drawing.Size(477, 338)
-        Me.dgAbt.TabIndex = 136
+        Me.hlp.SetHelpNavigator(Me.dgTyp, System.Windows.Forms.HelpNavigator.Topic)
+        Me.dgTyp.Location = New System.Drawing.Point(0, 45)
+        Me.dgTyp.Margin = New System.Windows.Forms.Padding(0)
+        Me.dgTyp.MultiSelect = False
+        Me.dgTyp.Name = "dgTyp"
+        Me.dgTyp.RowHeadersWidth = 25
+        Me.dgTyp.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
+        Me.dgTyp.ShowEditingIcon = False
+        Me.hlp.SetShowHelp(Me.dgTyp, True)
+        Me.dgTyp.Size = New System.Drawing.Size(477, 338)
+        Me.dgTyp.TabIndex = 136
         '
         'colID
         '
@@ -299,13 +299,13 @@ Partial Class ParkAddTyp
         Me.Name = "ParkAddTyp"
         Me.Text = "Parkplatztypen bearbeiten"
         Me.TableLayoutPanel1.ResumeLayout(False)
-        CType(Me.dgAbt, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.dgTyp, System.ComponentModel.ISupportInitialize).EndInit()
         Me.TableLayoutPanel2.ResumeLayout(False)
         Me.ResumeLayout(False)
 
     End Sub
     Friend WithEvents TableLayoutPanel1 As TableLayoutPanel
-    Friend WithEvents dgAbt As ISH.ISH_DataGridView
+    Friend WithEvents dgTyp As ISH.ISH_DataGridView
     Friend WithEvents Panel1 As Panel
     Friend WithEvents cmdAdd As Button
     Friend WithEvents TableLayoutPanel2 As TableLayoutPanel

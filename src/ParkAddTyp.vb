@@ -24,7 +24,7 @@ Public Class ParkAddTyp
 
     Private Sub ParkAddTyp_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' Only the designer columns, bound by DataPropertyName, are shown.
-        dgAbt.AutoGenerateColumns = False
+        dgTyp.AutoGenerateColumns = False
 
         FillTypCombo()
         FillTypeDG()
@@ -56,7 +56,7 @@ Public Class ParkAddTyp
             m_DataSource.OpenConnection()
 
             Dim Table As DataTable = FMParkplatzLayer.GetParkplatztypenByRkvId(m_DataSource, m_LiegId)
-            dgAbt.DataSource = Table
+            dgTyp.DataSource = Table
             m_datatable = Table
 
             ' The handler is attached to each newly loaded table, so any cell edit in the grid
@@ -169,13 +169,13 @@ Public Class ParkAddTyp
         MsgBox("Der Vorgang wurde abgebrochen!", MsgBoxStyle.Exclamation, "Abbruch...")
     End Sub
 
-    Private Sub dgAbt_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgAbt.CellContentClick
+    Private Sub dgTyp_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgTyp.CellContentClick
         Try
             m_DataSource.OpenConnection()
             ' Header clicks arrive with row index -1.
             If e.RowIndex <> -1 AndAlso e.ColumnIndex >= 0 Then
-                Dim row As DataGridViewRow = dgAbt.Rows(e.RowIndex)
-                If dgAbt.Columns(e.ColumnIndex).Name = colDelete.Name Then
+                Dim row As DataGridViewRow = dgTyp.Rows(e.RowIndex)
+                If dgTyp.Columns(e.ColumnIndex).Name = colDelete.Name Then
                     ' A type still assigned to a parking space cannot be deleted.
                     If FMParkplatzLayer.IsParkplatzTypUsed(m_DataSource, CInt(row.Cells(colID.Name).Value)) Then
                         MsgBox("Der Parkplatztyp ist noch einem Parkplatz zugeordnet.", MsgBoxStyle.Information)
@@ -203,11 +203,11 @@ Public Class ParkAddTyp
         End Try
     End Sub
 
-    Private Sub dgAbt_CellValidating(sender As Object, e As DataGridViewCellValidatingEventArgs) Handles dgAbt.CellValidating
+    Private Sub dgTyp_CellValidating(sender As Object, e As DataGridViewCellValidatingEventArgs) Handles dgTyp.CellValidating
         If e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 Then
             ' The typed text (FormattedValue) is checked: the cell's Value still holds the old name
             ' here. Appending "" lets Nothing compare equal to String.Empty.
-            If dgAbt.Columns(e.ColumnIndex).Name = colTyp.Name AndAlso e.FormattedValue & "" = String.Empty Then
+            If dgTyp.Columns(e.ColumnIndex).Name = colTyp.Name AndAlso e.FormattedValue & "" = String.Empty Then
                 MsgBox("Typ darf nicht leer sein!", MsgBoxStyle.Exclamation, "Typ...")
                 e.Cancel = True
             End If
