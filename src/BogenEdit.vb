@@ -180,8 +180,8 @@ Public Class BogenEdit
             Dim col As Integer
 
             hti = dgQualitaeten.HitTest(e.X, e.Y)
-            Dim row As Integer = hti.RowIndex.ToString
-            col = hti.ColumnIndex.ToString
+            Dim row As Integer = hti.RowIndex
+            col = hti.ColumnIndex
             Dim result As MsgBoxResult
 
             ' HitTest returns -1 for headers and empty space, which is why both indexes are

@@ -121,7 +121,7 @@ Partial Public Class ParkMain
                 m_GeschossId = gobj.RKVId.Substring(0, 14)
             Next
 
-            m_ObjIds = CStr(m_ObjIds).TrimEnd(","c)
+            m_ObjIds = m_ObjIds.TrimEnd(","c)
 
             If m_LiegId <> String.Empty Then
                 ShowScreen(ErrScreenEnum.NoError)
@@ -251,7 +251,7 @@ Partial Public Class ParkMain
             ' The selection is captured before the combo is rebound, so it can be restored
             ' afterwards.
             Dim Sel As Integer = AbtID
-            Dim dtb As New DataTable
+            Dim dtb As DataTable
 
             If chkAbt.Checked Then
                 dtb = FMParkplatzLayer.GetOnlyUsedAbteilungenByRKVIds(Me.m_datasource, m_ObjIds, VersionID)

@@ -270,10 +270,10 @@ Partial Public Class ParkMain
         If e.Button = MouseButtons.Right Then
             If tsbParkAttach.Checked = True Then
                 Dim hti As DataGridView.HitTestInfo = dgParkplatz.HitTest(e.X, e.Y)
-                Dim RowIndex As New Integer
+                Dim RowIndex As Integer
                 ' RowIndex is -1 on headers or empty grid space. All items that need a row are
                 ' then disabled, and no menu is shown.
-                RowIndex = hti.RowIndex.ToString
+                RowIndex = hti.RowIndex
 
                 ' The clicked column index is stored here for the search box to read.
                 cmsParkplatzSuchen.Tag = hti.ColumnIndex

@@ -131,7 +131,7 @@ Partial Public Class ParkMain
         End If
         ' Only rows shown under the current filter get the derived columns and colors.
         For Each dr As DataGridViewRow In dgParkplatz.Rows
-            Dim dRow As DataRow = CType(CType(dr.DataBoundItem, DataRowView).Row, DataRow)
+            Dim dRow As DataRow = CType(dr.DataBoundItem, DataRowView).Row
             'Hervorhebung von Dauerstellplätzen (wenn nicht freier Parkplatz)
             If dRow("PFREI") = False AndAlso Val(dRow("PERSTYPE").ToString) = 10 Then
                 If InStr(dRow("FILTER_DSTNRK").ToString.Trim, "'" & dRow("DSTNRK").ToString.Trim & "'") = 0 Then '<- nur der erste wird behandelt
@@ -348,8 +348,6 @@ Partial Public Class ParkMain
         ' merged view is built.
         tsbNutzerEdit.Checked = False
         ApplyDGParkplatzFilter()
-        Dim obj As Object = New Object()
-        obj.GetType().Assembly.CreateInstance(obj.GetType().FullName)
     End Sub
 
     Private Sub mnuShowOptionalFields_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuShowOptionalFields.Click

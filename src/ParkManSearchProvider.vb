@@ -92,7 +92,7 @@ Public Class ParkManSearchProvider
 										  End Function
 
 			Dim where = GetSQLWhere(Parameter, False, createParameterFunction)
-			Dim _Parameters As New List(Of DbParameter)
+			Dim _Parameters As List(Of DbParameter)
 
 			If where.Item1 <> String.Empty Then
 				SQL += " AND " + where.Item1 + vbNewLine

@@ -398,7 +398,7 @@ Public Class ucParkBogen
     ''' the designer sets.
     ''' </summary>
     Private Sub ColorChange(ByVal tCheckBox As CheckBox)
-        tCheckBox.BackColor = IIf(tCheckBox.Checked, System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(192, Byte), Integer)), System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer)))
+        tCheckBox.BackColor = IIf(tCheckBox.Checked, System.Drawing.Color.FromArgb(255, 192, 192), System.Drawing.Color.FromArgb(192, 255, 192))
     End Sub
 
     ''' <summary>
@@ -408,8 +408,8 @@ Public Class ucParkBogen
         Try
             Dim hti As DataGridView.HitTestInfo = Me.dgOBJ.HitTest(e.X, e.Y)
 
-            Dim RowIndex As Integer = CInt(hti.RowIndex.ToString)
-            Dim ColIndex As Integer = CInt(hti.ColumnIndex.ToString)
+            Dim RowIndex As Integer = hti.RowIndex
+            Dim ColIndex As Integer = hti.ColumnIndex
             Me.cmsBogenAdd.Enabled = False
             Me.cmsBogenEnddate.Enabled = False
             Me.cmsBoegenMerge.Enabled = False

@@ -452,7 +452,7 @@ Public Class PARKDataProvider
     ''' Substring from throwing on names shorter than 3 characters.
     ''' </summary>
     Private Function ReplaceDBPersName(ByVal Name As String) As String
-        If Name <> String.Empty AndAlso CStr(Name).Length >= 3 AndAlso Name.Substring(0, 3) = "***" Then
+        If Name <> String.Empty AndAlso Name.Length >= 3 AndAlso Name.Substring(0, 3) = "***" Then
             '*** FREIER PP ***
             Return "*** FREIER PP ***"
         Else
