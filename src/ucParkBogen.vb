@@ -662,23 +662,23 @@ Public Class ucParkBogen
         ' window is 640 wide, placed at x 0, 640 and 1280.
         Dim w As Integer = scr.WorkingArea.Width / m_ReportWindows.Count
         Dim i As Integer = 0
-        For Each w_ As Form In m_ReportWindows.Values
-            w_.WindowState = FormWindowState.Normal
-            w_.Location = New Point(w * i, 0)
-            w_.Size = New Size(w, scr.WorkingArea.Height)
+        For Each Report As Form In m_ReportWindows.Values
+            Report.WindowState = FormWindowState.Normal
+            Report.Location = New Point(w * i, 0)
+            Report.Size = New Size(w, scr.WorkingArea.Height)
             i += 1
         Next
     End Sub
 
     Private Sub MinimizeWindows(ByVal sender As Object, ByVal e As System.EventArgs)
-        For Each w_ As Form In m_ReportWindows.Values
-            w_.WindowState = FormWindowState.Minimized
+        For Each Report As Form In m_ReportWindows.Values
+            Report.WindowState = FormWindowState.Minimized
         Next
     End Sub
 
     Private Sub RestoreWindows(ByVal sender As Object, ByVal e As System.EventArgs)
-        For Each w_ As Form In m_ReportWindows.Values
-            w_.WindowState = FormWindowState.Normal
+        For Each Report As Form In m_ReportWindows.Values
+            Report.WindowState = FormWindowState.Normal
         Next
     End Sub
 #End Region
