@@ -16,7 +16,6 @@ Public Class FUpdateIPA
     Private m_Version As Integer
     Private m_Bestand As Boolean
     Private m_Versions As DataTable
-    Private m_ObjIds() As String
     Private m_EnableEvents As Boolean = True
 #End Region
 
@@ -102,10 +101,6 @@ Public Class FUpdateIPA
         m_Version = VersionId
         m_Bestand = Bestand
         m_Versions = Versions
-
-        'Alle Objekte ermitteln und sortieren
-        m_ObjIds = ISH.BLL.Common.ObjectKeyProvider.GetObjIds_FromROOMs_Arr()
-        System.Array.Sort(m_ObjIds)
 
         'Liste befüllen
         FillVersionList()

@@ -107,18 +107,6 @@ Namespace ISH.BLL.Common
             Return result
         End Function
 
-        ''' <summary>The object ids (first 10 characters of the RKV ids) of the drawing's elements, sorted, without duplicates.</summary>
-        Public Shared Function GetObjIds_FromROOMs_Arr() As String()
-            Dim ids As New List(Of String)
-            If Doc IsNot Nothing Then
-                For Each g As ISHGBase In Doc.GraphDoc.GraphObjects
-                    If g.RKVId IsNot Nothing AndAlso g.RKVId.Length >= 10 AndAlso Not ids.Contains(g.RKVId.Substring(0, 10)) Then ids.Add(g.RKVId.Substring(0, 10))
-                Next
-            End If
-            ids.Sort()
-            Return ids.ToArray()
-        End Function
-
     End Class
 
     Public Class FMCommon
